@@ -423,7 +423,7 @@ L0:     MsgBox("Select Error: " & Err.Description)
             txtResult.Refresh()
             pm_Fall_thru_and_Terminate = False
 
-            Start_Time = Timer
+            Start_Time = Microsoft.VisualBasic.Timer
 
             Visit_Setup_and_Run()
         Else
@@ -467,7 +467,7 @@ L0:     MsgBox(Err.Description)
         Visit_cps(1)
         put_line_mgr("")
         put_line_mgr(" (" & Format_Double(TOTAL) & ") Permutations/Combinations")
-        put_line_mgr("  Processing time = " & FormatNumber(Timer - Start_Time, 2) & " seconds")
+        put_line_mgr("  Processing time = " & FormatNumber(Microsoft.VisualBasic.Timer - Start_Time, 2) & " seconds")
 
         If StrBuf_char_count > 0 Then : StrBuf_All.Append(StrBuffer.ToString) : End If
         txtResult.Text = StrBuf_All.ToString
