@@ -366,6 +366,17 @@ Module SYN_Globals_init
         TF_Illegal_Sequence_array(8, 5) = Subscript.X
         TF_Illegal_Sequence_array(8, 8) = Subscript.X  '  toggles between Z and Z  (this for CMOS only - not always part of SIMULATION_SECTION
 
+        ' The next state is the primitive just traced; gates 4 to 9 are counted in their own
+        ' bucket, every other part in bucket One, and nothing is removed.
+        For j = 1 To 10
+            For j1 = 1 To 10
+                Gate_S_M_array1(j, j1, 0) = j1
+                Gate_S_M_array1(j, j1, 1) = If(j1 >= 4 And j1 <= 9, j1, Subscript.One)
+                Gate_S_M_array1(j, j1, 2) = Subscript.One
+                Gate_S_M_array1(j, j1, 3) = Subscript.One
+            Next
+        Next
+
         Composite_Gate_state = Initial_Condition.Low
 
         '--------------------------

@@ -158,5 +158,45 @@ Module SYN_e_h
 		SIM = 2
 		SYN = 3
 	End Enum
+	''' <summary>
+	''' Indexes Section_Name; Comment is END_OF_SPEC.
+	''' </summary>
+	Enum Section_name_enum
+		IN_OUT_SIGNALS = 0
+		NETLIST = 2
+		Options = 3
+		PARTS = 4
+		Comment = 6
+	End Enum
+	''' <summary>
+	''' Input counts of calnelio, calnelio_c and calnelio_cp.
+	''' </summary>
+	Enum optional_ff_enum
+		DFFS = 2
+		DFFAS = 3
+		DFFSR = 4
+	End Enum
+	Enum sig_type_enum
+		CLOCK = 1
+	End Enum
+	Enum sim_result_enum
+		Initial = 0
+		View_IN_OUT = 1
+	End Enum
+	''' <summary>
+	''' WAV_err (3): the stored solutions are simulated again instead of searched for.
+	''' </summary>
+	Enum syn_result_enum
+		Initial = 0
+		View_IN_OUT = 1
+		WAV_err = 3
+	End Enum
+	Enum Waveform_print_mode_enum
+		Default_Waveform_Print = 0
+		Print_IN_OUT_Waveforms = 3
+	End Enum
+	Enum operator_format_enum
+		Infix = 0
+	End Enum
 
 End Module
