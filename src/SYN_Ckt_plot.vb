@@ -137,6 +137,65 @@ Module SYN_Ckt_plot
             Next
         Next 'end_order_sort
     End Sub
+    ''' <summary>
+    ''' Draws part k at Map_field(field_num).Next_Line: box top row, one row per input (input i
+    ''' on row i, the output on row 1), box bottom row; then builds its Boolean expression.
+    ''' Returns the row offset of input 1.
+    ''' </summary>
+    Function Load_Map_with_Part(ByRef spec As SpecRecord, ByRef Print_Map_ptr() As String, ByRef field_num As Integer, ByRef first_line_min As Integer, ByRef k As Integer) As Integer
+        Dim j, f, src, in_part, n, p, top, align As Integer
+        Dim sym, name_, expr, op As String
+        Part_used_count = Part_used_count + 1
+        Map_load_order_of_Parts_list(k) = Part_used_count
+        p = SYN_Globals_h.Parts_list(k).Primitive
+        n = SYN_Globals_h.Parts_list(k).Input_count
+        ' Flip-flop pins keep their D, CK, CLR, PRE order.
+        If p <> 10 Then sort_input_signals(k)
+        op = Bool_Op_Name(spec, SYN_Globals_h.Parts_list(k).Name_)
+        expr = ""
+        top = Map_field(field_num).Next_Line
+        align = Map_field(field_num).Align_col
+        For j = 0 To n + 1
+            If p = 10 Then
+                f = CInt(IIf(j > n, 5, j))
+                sym = Symbol(10 + f \ 3, f Mod 3 + 1)
+            ElseIf j >= 2 And j <= n Then
+                sym = Replace(Replace(Replace(Symbol(p, 1), HO, " "), LU, VE), RU, VE)
+            Else
+                sym = Symbol(p, CInt(IIf(j > n, 3, j + 1)))
+            End If
+            Fill_string(Print_Map_ptr(top + j), align, align + Len(sym) - 1, sym, False, "")
+            Print_map_Line_is_active(top + j) = True
+            Map_field(field_num).Last_col_max = Maximize(Map_field(field_num).Last_col_max, align + Len(sym) - 1)
+            If j >= 1 And j <= n Then
+                src = perm_num_cp(SYN_Globals_h.Source(SYN_Globals_h.xstimLast + k).First_input_col + j - 1)
+                name_ = RTrim(Netlist_name(src))
+                Fill_string(Print_Map_ptr(top + j), 1, align - 1, name_, RightJustify, "")
+                Map_field(field_num).First_col_min = Math.Min(Map_field(field_num).First_col_min, align - Len(name_))
+                If j > 1 Then expr = expr & CStr(IIf(p = 10, ", ", op))
+                ' A part whose trace-back is in progress closes a feedback loop: it keeps its name.
+                in_part = src - SYN_Globals_h.xstimLast
+                If in_part > 0 AndAlso in_part <> k AndAlso Not Boolean_Trace_Back_Part_in_Progress(SYN_Globals_h.Xstim_count + in_part) Then
+                    name_ = "//" & (SYN_Globals_h.Xstim_count + in_part) & "/"
+                    If SYN_Globals_h.Parts_list(in_part).Input_count > 1 And SYN_Globals_h.Parts_list(in_part).Primitive <> 10 Then name_ = "(" & name_ & ")"
+                End If
+                expr = expr & name_
+            End If
+        Next j
+        Map_field(field_num).First_col = Map_field(field_num).First_col_min
+        Map_field(field_num).Last_col = Map_field(field_num).Last_col_max
+        Map_field(field_num).Next_Line = top + n + 2
+        first_line_min_sav = Maximize(first_line_min_sav, top + n + 3)
+        If p = 10 Then
+            expr = Trim(op) & "(" & expr & ")"
+        ElseIf p = 3 Then
+            expr = op & expr
+        End If
+        Boolean_expression(SYN_Globals_h.Xstim_count + k) = expr
+        Boolean_part_plot_order_count = Boolean_part_plot_order_count + 1
+        Boolean_part_plot_order(Boolean_part_plot_order_count) = SYN_Globals_h.Xstim_count + k
+        Load_Map_with_Part = 1
+    End Function
     Private Sub Place_Part(ByRef spec As SpecRecord_h.SpecRecord, ByRef Print_Map_ptr() As String, ByRef src_num As Integer, ByRef field_num As Integer, ByRef first_line_min As Integer)
         '-----------------
         Dim arg_spill_flag As Integer = 1
@@ -341,8 +400,8 @@ Module SYN_Ckt_plot
                 ' replacement.
                 If InStr(Boolean_expression(CInt(part_num)), "//") = 0 Then
                     For u = Xstim_count + 1 To SYN_Globals_h.Xstim_count + SYN_Globals_h.Part_count_totl
-                        If InStr(Boolean_expression(CInt(u)), "//" & part_num) <> 0 Then
-                            Boolean_expression(CInt(u)) = Replace(Boolean_expression(CInt(u)), "//" & part_num, Boolean_expression(CInt(part_num)))
+                        If InStr(Boolean_expression(CInt(u)), "//" & part_num & "/") <> 0 Then
+                            Boolean_expression(CInt(u)) = Replace(Boolean_expression(CInt(u)), "//" & part_num & "/", Boolean_expression(CInt(part_num)))
                             substitution_occured_flag = True
                         End If
                     Next u
