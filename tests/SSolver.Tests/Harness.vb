@@ -1,0 +1,37 @@
+''' <summary>
+''' Starts the program's shared state once, as the start does, and drives a tool window as a user
+''' does: show it, click Go, read the output box.
+''' </summary>
+Friend Module Harness
+    Private Started As Boolean
+
+    Sub Start()
+        If Not Started Then Initialize_SubMain()
+        Started = True
+    End Sub
+
+    Function Go(frm As Form) As String
+        If Not frm.Visible Then frm.Show()
+        Application.DoEvents()
+        CType(frm.Controls.Find("cmdDoIt", True)(0), Button).PerformClick()
+        Return frm.Controls.Find("txtResult", True)(0).Text
+    End Function
+
+    ''' <summary>
+    ''' Runs SSolver.exe from the program folder with the given arguments and returns the process.
+    ''' </summary>
+    Function Launch(args As String) As Process
+        Start()
+        Dim info As New ProcessStartInfo("mono", "SSolver.exe " & args)
+        info.WorkingDirectory = App_root
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Return Process.Start(info)
+    End Function
+
+    Function Spec_File(text As String) As String
+        Dim path As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(path, text)
+        Return path
+    End Function
+End Module
