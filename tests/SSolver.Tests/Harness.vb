@@ -5,9 +5,14 @@
 Friend Module Harness
     Private Started As Boolean
 
+    ''' <summary>
+    ''' The settings of a fresh install, with the paths and tables that the start sets.
+    ''' </summary>
     Sub Start()
         If Not Started Then Initialize_SubMain()
         Started = True
+        IO.File.Delete(Config_File_PathName)
+        LoadConfig()
     End Sub
 
     Function Go(frm As Form) As String

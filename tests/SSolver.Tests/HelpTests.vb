@@ -1,0 +1,36 @@
+Public Class HelpTests
+    Sub New()
+        Start()
+    End Sub
+
+    <Theory>
+    <InlineData(GetType(frmBoolHelp), "BEQ_Help.rtf", "BOOLEAN EQUATION PROCESSOR")>
+    <InlineData(GetType(frmPermHelp), "PERM_Help.rtf", "PERMUTATION GENERATOR")>
+    <InlineData(GetType(frmRandHelp), "RAND_Help.rtf", "RANDOM NUMBER GENERATOR")>
+    <InlineData(GetType(frmSimHelp), "SIM_Help.rtf", "LOGIC SIMULATION")>
+    <InlineData(GetType(frmSynHelp), "SYN_Help.rtf", "LOGIC SYNTHESIS")>
+    <InlineData(GetType(frmSS_Overview), "SS_Overview.rtf", "Synthesis")>
+    Public Sub Each_help_window_loads_its_file(window As Type, file As String, title As String)
+        Assert.True(IO.File.Exists(IO.Path.Combine(App_root, "Help", file)))
+        Dim frm As Form = Activator.CreateInstance(window)
+        frm.Show()
+        Dim text As String = frm.Controls.Find("txtHelp", True)(0).Text
+        frm.Dispose()
+        Assert.Contains(title, text)
+        Assert.DoesNotContain("{\rtf", text)
+    End Sub
+
+    <Theory>
+    <InlineData(GetType(frmBoolWindow), "Boolean", "(3) Boolean equations processed")>
+    <InlineData(GetType(frmSimWindow), "Simulation", "Circuit Output meets the Input specification")>
+    <InlineData(GetType(frmSynWindow), "Synthesis", "(1) solution found")>
+    Public Sub Each_example_spec_runs_through_its_window(window As Type, folder As String, verdict As String)
+        Dim frm As Form = If(window Is GetType(frmSynWindow), Global.SSolver.My.MyProject.Forms.frmSynWindow, Activator.CreateInstance(window))
+        Dim spec As String = IO.Directory.GetFiles(IO.Path.Combine(App_root, "Examples", folder))(0)
+        frm.Show()
+        CType(frm.Controls.Find("txtEquation", True)(0), RichTextBox).LoadFile(spec, RichTextBoxStreamType.PlainText)
+        Dim result As String = Go(frm)
+        frm.Dispose()
+        Assert.Contains(verdict, result)
+    End Sub
+End Class
