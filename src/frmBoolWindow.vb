@@ -914,6 +914,8 @@ L0:
         If rtBox.SelectionLength > 0 Then
             PrintDialog1.PrinterSettings.PrintRange = Drawing.Printing.PrintRange.Selection
             print_text_selected = rtBox.SelectedText
+        Else
+            PrintDialog1.PrinterSettings.PrintRange = Drawing.Printing.PrintRange.AllPages
         End If
         Dim Print_is_Approved As DialogResult = PrintDialog1.ShowDialog()
         If Print_is_Approved = Windows.Forms.DialogResult.OK Then

@@ -710,6 +710,8 @@ L0:     MsgBox(Err.Description)
         If rtBox.SelectionLength > 0 Then
             PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.Selection
             print_text_selected = rtBox.SelectedText
+        Else
+            PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.AllPages
         End If
 
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then

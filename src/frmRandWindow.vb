@@ -536,6 +536,8 @@ Block_Input_Error:
         If rtBox.SelectionLength > 0 Then
             PrintDialog1.PrinterSettings.PrintRange = Drawing.Printing.PrintRange.Selection
             print_text_selected = rtBox.SelectedText
+        Else
+            PrintDialog1.PrinterSettings.PrintRange = Drawing.Printing.PrintRange.AllPages
         End If
 
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
