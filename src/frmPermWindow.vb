@@ -449,7 +449,7 @@ L0:     MsgBox(Err.Description)
 
         Src_count = CInt(txtPermNumInputs.Text)
         If txtPermOutputSize.Text = "" Then                       'Updated for version 3.3
-            Snk_count = Src_count
+            Snk_count = Perm_Output_Width
         Else
             Snk_count = CInt(txtPermOutputSize.Text)
         End If

@@ -47,6 +47,19 @@ Public Class PermutationRandomTests
     End Sub
 
     <Fact>
+    Public Sub Rows_have_the_group_width_of_the_header_when_group_size_is_blank_above_99_digits()
+        Str_Config(14) = "False"
+        Dim frm As New frmPermWindow
+        frm.Show()
+        frm.txtPermNumInputs.Text = "100"
+        frm.cbTest_q.Checked = True
+        Dim result As String = Go(frm)
+        frm.Dispose()
+        Assert.StartsWith("Digits/Group = 100^99 NO CONSTRAINTS", result)
+        Assert.Contains(vbCrLf & New String("1"c, 99) & vbCrLf & New String("1"c, 98) & "2" & vbCrLf, result)
+    End Sub
+
+    <Fact>
     Public Sub Unique_random_numbers_give_each_number_of_the_range_once()
         Dim result As String = Draw("1", "6", "6")
         Dim numbers As New List(Of String)(Split(result, vbCrLf))
