@@ -26,7 +26,6 @@ Friend Module Harness
     ''' Runs SSolver.exe from the program folder with the given arguments and returns the process.
     ''' </summary>
     Function Launch(args As String) As Process
-        Start()
         Dim info As New ProcessStartInfo("mono", "SSolver.exe " & args)
         info.WorkingDirectory = App_root
         info.UseShellExecute = False

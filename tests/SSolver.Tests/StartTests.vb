@@ -7,7 +7,7 @@ Public Class StartTests
     <InlineData(Nothing, " Boolean Equation Processor")>
     Public Sub Start_opens_the_window_that_the_settings_name(tool As String, caption As String)
         Start()
-        If tool Is Nothing Then IO.File.Delete(Config_File_PathName) Else IO.File.WriteAllLines(Config_File_PathName, {tool})
+        If tool IsNot Nothing Then IO.File.WriteAllLines(Config_File_PathName, {tool})
         Dim program As Process = Launch("")
         Dim windows As String = ""
         Try
@@ -19,7 +19,6 @@ Public Class StartTests
             Next
         Finally
             program.Kill()
-            IO.File.Delete(Config_File_PathName)
         End Try
         Assert.Contains("""" & caption & """", windows)
     End Sub
@@ -27,8 +26,6 @@ Public Class StartTests
     <Fact>
     Public Sub An_option_set_in_a_window_is_restored_after_a_restart()
         Start()
-        IO.File.Delete(Config_File_PathName)
-        LoadConfig()
         Dim first As New frmPermWindow
         first.Show()
         first.cbSort.Checked = True
@@ -38,14 +35,11 @@ Public Class StartTests
         second.Show()
         Assert.True(second.cbSort.Checked)
         second.Dispose()
-        IO.File.Delete(Config_File_PathName)
     End Sub
 
     <Fact>
     Public Sub Every_window_loads_on_a_fresh_install()
         Start()
-        IO.File.Delete(Config_File_PathName)
-        LoadConfig()
         For Each frm As Form In New Form() {New frmBoolWindow, New frmPermWindow, New frmRandWindow, New frmSimWindow, New frmSynWindow}
             frm.Show()
             Application.DoEvents()
