@@ -20,6 +20,21 @@ Public Class HelpTests
         Assert.DoesNotContain("{\rtf", text)
     End Sub
 
+    <Fact>
+    Public Sub Tutorial_hands_its_document_to_the_system_opener()
+        Dim browser As String = IO.Path.Combine(App_root, "browser.sh")
+        IO.File.Delete(browser & ".txt")
+        IO.File.WriteAllText(browser, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & browser & ".txt""" & vbLf)
+        Process.Start("chmod", "+x " & browser).WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", browser)
+        Launch_Tutorial()
+        For i As Integer = 1 To 50
+            If IO.File.Exists(browser & ".txt") Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(New Uri(IO.Path.Combine(App_root, "Help", "SS_Tutorial.html")).AbsoluteUri, IO.File.ReadAllText(browser & ".txt").Trim())
+    End Sub
+
     <Theory>
     <InlineData(GetType(frmBoolWindow), "Boolean", "(3) Boolean equations processed")>
     <InlineData(GetType(frmSimWindow), "Simulation", "Circuit Output meets the Input specification")>
