@@ -138,9 +138,9 @@ Friend Class frmRandWindow
         Exit Sub
 
 SaveAs_Click_Error:
-        ' The error handler checks the chosen file's attributes to tell a read-only file from
-        ' other save failures.
-        attr = FileSystem.GetAttr(CommonDialog1Save.FileName)
+        ' The error handler checks the attributes of the chosen file, where it exists, to tell a
+        ' read-only file from other save failures.
+        If System.IO.File.Exists(CommonDialog1Save.FileName) Then attr = FileSystem.GetAttr(CommonDialog1Save.FileName)
         If (attr And Microsoft.VisualBasic.FileAttribute.ReadOnly) = Microsoft.VisualBasic.FileAttribute.ReadOnly Then
             MsgBox("File is Read-Only")
         Else
@@ -183,11 +183,11 @@ MapFile_Error:
     End Sub
 
     Private Sub mnuWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWeb.Click
-        System.Diagnostics.Process.Start("http://www.tools-home.example/")
+        Launch_Address("http://www.tools-home.example/")
     End Sub
 
     Private Sub mnuSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSupport.Click
-        System.Diagnostics.Process.Start("mailto:support@tools-home.example?subject=Simple Solver Comments")
+        Launch_Address("mailto:support@tools-home.example?subject=Simple Solver Comments")
     End Sub
 
     Private Sub mnuOverview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOverview.Click
