@@ -25,6 +25,9 @@ Public Class CommandLineTests
     Public Sub Syn_prints_the_solutions()
         Dim report As String = Run("syn spec.txt", "PARTS and inv=0" & vbCrLf & AND_spec)
         Assert.Contains("(1) solution found", report)
+        ' As in the Synthesis window, NO_GLITches rejects the XOR circuits: both inputs change at tic 3.
+        report = Run("syn spec.txt", "PARTS and or inv" & vbCrLf & "OPTIONS NO_GLITches SOLUTION_All WAVEFORM_1" & vbCrLf & "IN_OUT_SIGNALS" & vbCrLf & "A 0101;" & vbCrLf & "B 0011;" & vbCrLf & "Y 0110;" & vbCrLf & "END_OF_SPEC")
+        Assert.Contains("No solutions found", report)
     End Sub
 
     <Fact>
