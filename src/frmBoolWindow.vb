@@ -537,13 +537,13 @@ Err_mnuSaveOutput_Click:
 
     Private Sub mnuWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWeb.Click
 
-        System.Diagnostics.Process.Start("http://www.tools-site.example/")
+        Launch_Address("http://www.tools-site.example/")
 
     End Sub
 
     Private Sub mnuSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSupport.Click
 
-        System.Diagnostics.Process.Start("mailto:support@tools-site.example?subject=Simple Solver Comments")
+        Launch_Address("mailto:support@tools-site.example?subject=Simple Solver Comments")
 
     End Sub
 

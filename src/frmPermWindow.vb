@@ -204,13 +204,13 @@ L0:     MsgBox("Select Error: " & Err.Description)
 
     Private Sub mnuWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWeb.Click
 
-        System.Diagnostics.Process.Start("http://home.example/tools/")
+        Launch_Address("http://home.example/tools/")
 
     End Sub
 
     Private Sub mnuSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSupport.Click
 
-        System.Diagnostics.Process.Start("mailto:support@mail.example?subject=Simple Solver Comments")
+        Launch_Address("mailto:support@mail.example?subject=Simple Solver Comments")
 
     End Sub
 

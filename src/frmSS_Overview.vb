@@ -1,6 +1,6 @@
 Friend Class frmSS_Overview
     Private Sub Link_Clicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles txtHelp.LinkClicked
-        System.Diagnostics.Process.Start(e.LinkText)
+        Launch_Address(e.LinkText)
     End Sub
 
     Private Sub frmSS_Overview_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -520,12 +520,12 @@ Err_Handler:
 
     Private Sub mnuWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWeb.Click
         Dim Loc As String = "http://www.solver.example/"
-        System.Diagnostics.Process.Start(Loc)
+        Launch_Address(Loc)
     End Sub
 
     Private Sub mnuSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSupport.Click
         Dim strURL As String = "mailto:support@solver.example?subject=Simple Solver Comments"
-        System.Diagnostics.Process.Start(strURL)
+        Launch_Address(strURL)
     End Sub
 
     Private Sub mnuOverview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOverview.Click

@@ -391,11 +391,11 @@ Err_Handler:
     End Sub
 
     Private Sub mnuWeb_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuWeb.Click
-        Process.Start("http://www.solver.example/")
+        Launch_Address("http://www.solver.example/")
     End Sub
 
     Private Sub mnuSupport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSupport.Click
-        Process.Start("mailto:support@solver.example?subject=Simple Solver Comments")
+        Launch_Address("mailto:support@solver.example?subject=Simple Solver Comments")
     End Sub
 
     Private Sub mnuOverview_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOverview.Click

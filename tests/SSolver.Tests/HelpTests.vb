@@ -20,19 +20,34 @@ Public Class HelpTests
         Assert.DoesNotContain("{\rtf", text)
     End Sub
 
-    <Fact>
-    Public Sub Tutorial_hands_its_document_to_the_system_opener()
+    ''' <summary>
+    ''' Runs open with a $BROWSER stand-in and returns the address that reached it.
+    ''' </summary>
+    Private Shared Function Opened(open As Action) As String
         Dim browser As String = IO.Path.Combine(App_root, "browser.sh")
         IO.File.Delete(browser & ".txt")
         IO.File.WriteAllText(browser, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & browser & ".txt""" & vbLf)
         Process.Start("chmod", "+x " & browser).WaitForExit()
         Environment.SetEnvironmentVariable("BROWSER", browser)
-        Launch_Tutorial()
+        open()
         For i As Integer = 1 To 50
             If IO.File.Exists(browser & ".txt") Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Assert.Equal(New Uri(IO.Path.Combine(App_root, "Help", "SS_Tutorial.html")).AbsoluteUri, IO.File.ReadAllText(browser & ".txt").Trim())
+        Return IO.File.ReadAllText(browser & ".txt").Trim()
+    End Function
+
+    <Fact>
+    Public Sub Tutorial_hands_its_document_to_the_system_opener()
+        Assert.Equal(New Uri(IO.Path.Combine(App_root, "Help", "SS_Tutorial.html")).AbsoluteUri, Opened(AddressOf Launch_Tutorial))
+    End Sub
+
+    <Fact>
+    Public Sub Web_item_hands_its_address_to_the_system_opener()
+        Dim frm As New frmBoolWindow
+        frm.Show()
+        Assert.Equal("http://www.tools-site.example/", Opened(AddressOf frm.mnuWeb.PerformClick))
+        frm.Dispose()
     End Sub
 
     <Theory>
