@@ -467,7 +467,7 @@ OpenErrorHandler:
 Err_mnuSave_Click:
         ' Inside the handler, the file attributes separate a read-only target from other save
         ' errors.
-        File_attributes = GetAttr(Rqmts_Spec_File_Name)
+        If System.IO.File.Exists(Rqmts_Spec_File_Name) Then File_attributes = GetAttr(Rqmts_Spec_File_Name)
         If (File_attributes And vbReadOnly) = vbReadOnly Then
             MsgBox("File is Read-Only")
         Else
@@ -494,7 +494,7 @@ Err_mnuSave_Click:
         Exit Sub
 
 mnuSaveInput_Click_Error:
-        File_attributes = GetAttr(CommonDialog1Save.FileName)
+        If System.IO.File.Exists(CommonDialog1Save.FileName) Then File_attributes = GetAttr(CommonDialog1Save.FileName)
         If (File_attributes And vbReadOnly) = vbReadOnly Then
             MsgBox("File is Read-Only")
         Else
@@ -517,7 +517,7 @@ mnuSaveInput_Click_Error:
         Exit Sub
 
 Err_mnuSaveOutput_Click:
-        File_attributes = GetAttr(CommonDialog1Save.FileName)
+        If System.IO.File.Exists(CommonDialog1Save.FileName) Then File_attributes = GetAttr(CommonDialog1Save.FileName)
         If (File_attributes And vbReadOnly) = vbReadOnly Then
             MsgBox("File is Read-Only")
         Else

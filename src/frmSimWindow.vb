@@ -453,7 +453,7 @@ Err_Handler:
 
 Err_Handler:
         ' GetAttr on the target path separates a read-only file from other save errors.
-        Dim file_attr As FileAttribute = GetAttr(Rqmts_Spec_File_Name)
+        Dim file_attr As FileAttribute = If(System.IO.File.Exists(Rqmts_Spec_File_Name), GetAttr(Rqmts_Spec_File_Name), FileAttribute.Normal)
         If file_attr And FileAttribute.ReadOnly Then
             MsgBox("File is Read-Only")
         Else
@@ -477,7 +477,7 @@ Err_Handler:
         Exit Sub
 
 Err_Handler:
-        Dim file_attr As FileAttribute = GetAttr(CommonDialog1Save.FileName)
+        Dim file_attr As FileAttribute = If(System.IO.File.Exists(CommonDialog1Save.FileName), GetAttr(CommonDialog1Save.FileName), FileAttribute.Normal)
         If file_attr And FileAttribute.ReadOnly Then
             MsgBox("File is Read-Only")
         Else
@@ -504,7 +504,7 @@ Err_Handler:
         Exit Sub
 
 Err_Handler:
-        Dim file_attr As FileAttribute = GetAttr(CommonDialog1Save.FileName)
+        Dim file_attr As FileAttribute = If(System.IO.File.Exists(CommonDialog1Save.FileName), GetAttr(CommonDialog1Save.FileName), FileAttribute.Normal)
         If file_attr And FileAttribute.ReadOnly Then
             MsgBox("File is Read-Only")
         Else

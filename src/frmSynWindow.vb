@@ -376,7 +376,7 @@ Err_Handler:
         Call Save_Error(CommonDialog1Save.FileName)
     End Sub
     Private Sub Save_Error(ByVal FName As String)
-        If GetAttr(FName) And FileAttribute.ReadOnly Then
+        If System.IO.File.Exists(FName) AndAlso (GetAttr(FName) And FileAttribute.ReadOnly) Then
             MsgBox("File is Read-Only")
         Else
             MsgBox("Save Error: " + Err.Description)

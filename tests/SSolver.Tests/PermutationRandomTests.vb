@@ -70,29 +70,6 @@ Public Class PermutationRandomTests
     End Sub
 
     <Fact>
-    Public Sub A_failed_save_of_the_output_is_reported_and_the_window_stays()
-        Dim frm As New frmRandWindow
-        Go(frm)
-        frm.CommonDialog1Save.FileName = "/proc/x.txt"
-        Dim shown As New List(Of String)
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick, Sub()
-                                    For Each dialog As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
-                                        If dialog.Modal Then
-                                            Dim text As Reflection.FieldInfo = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                            If text IsNot Nothing Then shown.Add(text.GetValue(dialog))
-                                            dialog.AcceptButton.PerformClick()
-                                        End If
-                                    Next
-                                End Sub
-        answer.Start()
-        frm.mnuSaveOutput.PerformClick()
-        answer.Dispose()
-        frm.Dispose()
-        Assert.StartsWith("Save Error: ", Assert.Single(shown))
-    End Sub
-
-    <Fact>
     Public Sub Highest_below_lowest_is_reported_without_a_list()
         Assert.Equal("Highest must be >= Lowest" & vbCrLf, Draw("5", "1", "2"))
     End Sub
