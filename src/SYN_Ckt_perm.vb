@@ -39,7 +39,7 @@ Module SYN_Ckt_perm
             ElseIf Parts_List_Primitive_count(4, 0) > 0 Then 'NOR input circuit can not have 0 or 1 INVs and be Combinational
                 If Parts_List_Primitive_count(4, 0) = Non_Output_Prims_count Then
                     Combinational_ckt_is_implied_by_PL = True
-                ElseIf Parts_List_Primitive_count(4, 0) + 1 = Non_Output_Prims_count And (Inverter_count_totl = 1 Or Parts_List_Primitive_count(4, 0) = 1 Or Parts_List_Primitive_count(8, 0) = 1) Then
+                ElseIf Parts_List_Primitive_count(4, 0) + 1 = Non_Output_Prims_count And (Inverter_count_totl = 1 Or Parts_List_Primitive_count(7, 0) = 1 Or Parts_List_Primitive_count(8, 0) = 1) Then
                     Combinational_ckt_is_implied_by_PL = True
                 End If
             ElseIf Parts_List_Primitive_count(5, 0) > 0 Then

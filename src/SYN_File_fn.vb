@@ -274,6 +274,7 @@ Optional ByRef header As String = "")
                     Next
 
                     Initial_part_name_count_totl = Initial_part_name_count_totl - 1
+                    part_count_totl = Initial_part_name_count_totl
 
                     valid_flag = True
                     Exit For

@@ -608,6 +608,8 @@ Module SYN_File_mn
             ElseIf CHA = "." Then
                 SYN_Get_word.BACKUP_CHAR(spec, 1, True)
                 Exit Do
+            ElseIf CHA = SYN_Get_word.chETX Then
+                Exit Do
             ElseIf CHA >= "0" And CHA <= "9" Then
                 number_str = CHA
                 ' At most three digits form one number, and a fourth digit starts the next

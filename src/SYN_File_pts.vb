@@ -232,8 +232,8 @@ Module SYN_File_pts
             End If
         Next i
 
-        ' An empty string also returns True.
-        Digits_0_to_9 = True
+        ' An empty string returns False, since it holds no count.
+        Digits_0_to_9 = string_in <> ""
     End Function
 
     Private Sub Get_Part_Count_Range_numbers(ByRef spec As SpecRecord)

@@ -358,7 +358,7 @@ Try_again_if_OUT_sync_on_OK:
 
         Full_capacity_AND_gate_count = 0
         ' Full-capacity AND gates are those with at least And_Inputs_needed_Max inputs, up to 10.
-        For I = And_Inputs_needed_Max To 10
+        For I = Math.Max(1, And_Inputs_needed_Max) To 10
             Full_capacity_AND_gate_count = Full_capacity_AND_gate_count + Parts_List_Primitive_count(4, I)
         Next
 
@@ -409,9 +409,9 @@ Try_again_if_OUT_sync_on_OK:
         ' Every stimulus and every part counts as an active source.
         Src_count_active = Xstim_count + Part_count_totl
 
+        Inverter_count_totl = Parts_List_Primitive_count(3, 0)
         SSL_Src_count_max = 2 * (Xstim_count + Part_count_totl - Inverter_count_totl) + 4
 
-        Inverter_count_totl = Parts_List_Primitive_count(3, 0)
         Sequential_Circuit_with_DFFs = Sequential_Circuit And Parts_List_Primitive_count(10, 0) > 0
 
         Exit Sub

@@ -785,7 +785,7 @@ Module SYN_Ssl_pp
         '9. Delete SSL values appearing only once.  That is, delete SSL items
         '   tagged only once in the ssl lists.
 
-        For j = 0 To 38
+        For j = 0 To 39
 
             ssl_tag_cnt(j) = 0
 

@@ -40,8 +40,8 @@ Module SYN_Ssl_pp1
 
     ''' <summary>
     ''' Deletes every entry of list i_snk whose dupt value is at most Num. Each deletion shifts the
-    ''' list, so the scan restarts at slot 1; the loop ends only when a scan reaches the zero
-    ''' terminator.
+    ''' list, so the scan restarts at slot 1; the loop ends when a scan reaches the zero terminator
+    ''' or the end of a full list.
     ''' </summary>
     Public Sub Delete_SSL_dupt_list_items_LT_EQ(ByRef i_snk As Integer, ByVal Num As Integer) ' Delete SSL 'dupt_list_items_less than or equal to num
 
@@ -68,7 +68,7 @@ Module SYN_Ssl_pp1
 
             Next j
 
-            If end_flag = True Then
+            If end_flag = True Or j > SSL_Src_count_max Then
 
                 Exit Do
 
@@ -106,7 +106,7 @@ Module SYN_Ssl_pp1
 
             Next j
 
-            If end_flag = True Then
+            If end_flag = True Or j > SSL_Src_count_max Then
 
                 Exit Do
 

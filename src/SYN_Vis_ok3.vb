@@ -307,7 +307,7 @@ Module SYN_Vis_ok3
 		If Expander_algorithm_rejects_Next_number Then
 			' This series therm is REDUNDANT, do not allow this input into the
 			' expander gate at this column.
-			For x1 As Integer = 4 To partLast
+			For x1 As Integer = 0 To partLast
 				Part_touched_bkfd(x1) = False
 				Expansion_signal_Count(x1) = 0
 			Next 

@@ -39,7 +39,7 @@ Module SYN_Ff_init
                     Exit For
 
                 ElseIf IN_SIGNAL_clk_type_count = 0 AndAlso _
-                Pos_clk_edge(stim, tic) Or Neg_clk_edge(stim, tic) Then  '$$$cp if mod
+                (Pos_clk_edge(stim, tic) Or Neg_clk_edge(stim, tic)) Then  '$$$cp if mod
 
                     first_out_sync_clk_edge_tic = tic
                     execute_abort = True

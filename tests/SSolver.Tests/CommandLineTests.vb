@@ -19,6 +19,9 @@ Public Class CommandLineTests
         Dim report As String = Run("sim spec.txt", AND_netlist)
         Assert.Contains("and_3  0001;  circuit output", report)
         Assert.Contains("Circuit Output meets the Input specification", report)
+        ' A NETLIST section may also end the spec.
+        report = Run("sim spec.txt", "PARTS and output" & vbCrLf & "OPTIONS waveform_1" & vbCrLf & Replace(AND_spec, "END_OF_SPEC", "NETLIST 1,2 3"))
+        Assert.Contains("Circuit Output meets the Input specification", report)
     End Sub
 
     <Fact>

@@ -58,6 +58,8 @@ Public Class SynthesisTests
     <Fact>
     Public Sub Sequential_circuits_are_found_a_latch_and_a_toggle_flip_flop()
         Assert.Contains("Q = R nor (S nor Q);", Run("PARTS nor=2" & vbCrLf & Signals("S 0100000;", "R 0000100;", "Q x111000;")))
+        ' One AND and one OR hold a state through a loop with no inversion.
+        Assert.Contains("Q = S or (R and Q);", Run("PARTS and=1 or=1 inv=0" & vbCrLf & Signals("S 01000100;", "R 01101110;", "Q 01100110;")))
         Assert.Contains("(1) Q = calnelio(not Q, CK);", Run("PARTS calnelio inv" & vbCrLf & Signals("CK:clk 01010101;", "Q 01100110;")))
         frm.Dispose()
     End Sub
