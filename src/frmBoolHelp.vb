@@ -73,9 +73,8 @@ L0:
         rectPrintingArea = New RectangleF(marginLeft, marginTop, intPrintAreaWidth, intPrintAreaHeight)
         sfmt = New StringFormat(StringFormatFlags.LineLimit)
         strText = txtHelp.Text
-        ' This uses the same test as mnuPrint_Click, so any selection means only the selected text
-        ' is printed.
-        If PrintDialog1.AllowSelection And txtHelp.SelectionLength > 0 Then
+        ' Only the selected text is printed when Selection is the range picked in the print dialog.
+        If PrintDialog1.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.Selection And txtHelp.SelectionLength > 0 Then
             strText = txtHelp.SelectedText
         End If
 
@@ -83,6 +82,7 @@ L0:
         ' +1.
         e.Graphics.MeasureString(Mid(strText, intCurrentChar + 1), textfont, New SizeF(intPrintAreaWidth, intPrintAreaHeight), sfmt, charsFitted, linesFilled)
         e.Graphics.DrawString(Mid(strText, intCurrentChar + 1), textfont, Brushes.Black, rectPrintingArea, sfmt)
+        textfont.Dispose() : sfmt.Dispose()
         ' intCurrentChar lives across PrintPage calls, so each page resumes where the last
         ' stopped. It resets to 0 after the last page so the next print starts at the beginning.
         intCurrentChar += charsFitted
@@ -96,7 +96,7 @@ L0:
         ' required to allow right clicking
         If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
             CopyToolStripMenuItem.Enabled = txtHelp.SelectionLength > 0
-            ContextMenuStrip1.Show()
+            ContextMenuStrip1.Show(txtHelp, eventArgs.Location)
         End If
 
     End Sub

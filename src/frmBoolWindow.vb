@@ -239,6 +239,7 @@ Friend Class frmBoolWindow
             Text = " " & Mid(Rqmts_Spec_File_Name, InStrRev(Rqmts_Spec_File_Name, "\") + 1) & Rd_only(Rqmts_Spec_File_Name)
         End If
         Test_Graphic.Dispose()
+        fontControl1.Dispose()
     End Sub
 
     Private Sub frmBoolWindow_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
@@ -809,8 +810,8 @@ L0:
 
     ''' <summary>
     ''' Prompts only when the text differs from the snapshot taken at the last load or save. Returns
-    ''' True only for Cancel. Yes saves first and returns False, as does No, so callers go ahead in
-    ''' both cases.
+    ''' True for Cancel, and for Yes when the save was cancelled or failed. No returns False, as
+    ''' does Yes after a save, so callers go ahead in both cases.
     ''' </summary>
     Private Function Save_Changes_Query() As Boolean
 
@@ -825,6 +826,7 @@ L0:
                 ' 6, 7 and 2 are the MsgBox results Yes, No and Cancel.
                 Case 6
                     mnuSave_Click(mnuSave, New System.EventArgs())
+                    Save_Changes_Query = Spec_Text_after_Load_or_Save <> txtEquation.Text
                 Case 7 : Save_Changes_Query = False 'No case
                 Case 2 : Save_Changes_Query = True
             End Select
@@ -1003,6 +1005,7 @@ L0:
 
         ' Draw the text to the paper surface.
         e.Graphics.DrawString(Mid(Lines_to_Print, print_char_pos + 1), PDF_Font, Brushes.Black, rectF, strFormat)
+        PDF_Font.Dispose() : strFormat.Dispose()
 
         ' Increment the character counter by the number of 
         ' characters printed.

@@ -767,6 +767,7 @@ L0:     MsgBox(Err.Description)
 
             e.Graphics.DrawString(Mid(in_text, char_index + 1), _
             pfont, Brushes.Black, printArea, fmt)
+            pfont.Dispose() : fmt.Dispose()
 
             char_index = char_index + chars_on_page
 
@@ -800,8 +801,8 @@ L0:     MsgBox(Err.Description)
     Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllToolStripMenuItem.Click
 
         txtResult.SelectionStart = 0
-        ' The selection length is the output cap, so any text up to that cap is selected in full.
-        txtResult.SelectionLength = Perm_Byte_Limit
+        ' The whole text is selected, also the closing lines written after the output cap is reached.
+        txtResult.SelectionLength = txtResult.TextLength
 
     End Sub
 
@@ -878,6 +879,7 @@ L0:     MsgBox(Err.Description)
         End If
 
         strw.Dispose()
+        curr_font.Dispose()
 
     End Sub
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -86,7 +86,7 @@ ExitL0:
         Dim PrintFormat As New StringFormat(StringFormatFlags.LineLimit)
         Dim modHTML As String = txtHelp.Text
         ' This must pick the same text on every page, since CurrentChar indexes into it.
-        If PrintDialog1.AllowSelection And txtHelp.SelectionLength > 0 Then
+        If PrintDialog1.PrinterSettings.PrintRange = PrintRange.Selection And txtHelp.SelectionLength > 0 Then
             modHTML = txtHelp.SelectedText
         End If
         ' With LineLimit, catCount counts only characters on lines that fit whole in the area. Mid
@@ -96,6 +96,7 @@ ExitL0:
         e.Graphics.DrawString(Mid(modHTML, CurrentChar + 1), _
                               printfont, Brushes.Black, _
                               modrozmiar, PrintFormat)
+        printfont.Dispose() : PrintFormat.Dispose()
         CurrentChar += catCount
         If CurrentChar < modHTML.Length Then
             e.HasMorePages = True
@@ -108,7 +109,7 @@ ExitL0:
 	Private Sub txtHelp_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtHelp.MouseUp
 		If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
             CopyToolStripMenuItem.Enabled = txtHelp.SelectionLength > 0
-            ContextMenuStrip1.Show()
+            ContextMenuStrip1.Show(txtHelp, eventArgs.Location)
 		End If
 		
 	End Sub

@@ -602,6 +602,7 @@ Block_Input_Error:
 
         'Print this page
         e.Graphics.DrawString(Mid(print_text, g + 1), font, Brushes.Black, rect_print, format)
+        font.Dispose() : format.Dispose()
 
         g = g + chars_fitted
         If g < print_text.Length Then  'This checks for all text done
@@ -701,6 +702,7 @@ Block_Input_Error:
             Me.Text = " " + MapFile_Path + Rd_only(MapFile_Path)
         End If
         The_Form_Graphic.Dispose()
+        font.Dispose()
 
     End Sub
 

@@ -67,12 +67,13 @@ L0:
             ' LineLimit stops a partly cut last line, so the measured count matches what is drawn.
             Dim strFrmt As New StringFormat(StringFormatFlags.LineLimit)
             Dim text As String = txtHelp.Text
-            ' Whenever text is selected, only the selection is printed.
-            If PrintDialog1.AllowSelection And txtHelp.SelectionLength > 0 Then text = txtHelp.SelectedText
+            ' Only the selection is printed when it is the range picked in the print dialog.
+            If PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.Selection And txtHelp.SelectionLength > 0 Then text = txtHelp.SelectedText
             ' Mid is 1-based, hence m + 1; with LineLimit, chars counts only whole lines that fit,
             ' e.g. 3000 of 5000 fit, so m becomes 3000 and the next page starts at character 3001.
             e.Graphics.MeasureString(Mid(text, m + 1), font, New SizeF(width, height), strFrmt, chars, lines)
             e.Graphics.DrawString(Mid(text, m + 1), font, Brushes.Black, printableRectangle, strFrmt)
+            font.Dispose() : strFrmt.Dispose()
             m = m + chars
             If m < text.Length Then
                 e.HasMorePages = True
@@ -86,7 +87,7 @@ L0:
     Private Sub txtHelp_MouseUp(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtHelp.MouseUp
         If eventArgs.Button = Windows.Forms.MouseButtons.Right Then
             Me.CopyToolStripMenuItem.Enabled = (txtHelp.SelectionLength > 0)
-            Me.ContextMenuStrip1.Show()
+            Me.ContextMenuStrip1.Show(txtHelp, eventArgs.Location)
         End If
     End Sub
 

@@ -114,6 +114,7 @@ Partial Class frmSimHelp
         '
         Me.PrintDialog1.AllowPrintToFile = False
         Me.PrintDialog1.AllowSelection = True
+        Me.PrintDialog1.Document = Me.PrintDocument1
         Me.PrintDialog1.UseEXDialog = True
         '
         'frmSimHelp

@@ -102,9 +102,8 @@ L0:
         pageFormat = New StringFormat(StringFormatFlags.LineLimit)
 
         stringForPage = txtHelp.Text
-        ' The selection is printed only when it is non-empty and the dialog offered the selection
-        ' option.
-        If PrintDialog1.AllowSelection And txtHelp.SelectionLength > 0 Then stringForPage = txtHelp.SelectedText
+        ' The selection is printed only when it is non-empty and picked as the range in the dialog.
+        If PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.Selection And txtHelp.SelectionLength > 0 Then stringForPage = txtHelp.SelectedText
 
         ' LineLimit keeps partly fitting lines off the page, so numberOfChars counts only text
         ' that is fully drawn below.
@@ -113,6 +112,7 @@ L0:
 
         ' Print each page of the document.
         e.Graphics.DrawString(Mid(stringForPage, CHAR_Print + 1), printFont, System.Drawing.Brushes.Black, marginBoundsF, pageFormat)
+        printFont.Dispose() : pageFormat.Dispose()
 
         ' With 10,000 characters and 3,000 fitting per page, the offset goes 3,000, 6,000, 9,000,
         ' 10,000, giving four pages.
@@ -132,7 +132,7 @@ L0:
     ) Handles txtHelp.MouseUp
         If eventArgs.Button = Windows.Forms.MouseButtons.Right Then
             CopyToolStripMenuItem.Enabled = (txtHelp.SelectionLength > 0)
-            ContextMenuStrip1.Show()
+            ContextMenuStrip1.Show(txtHelp, eventArgs.Location)
         End If
     End Sub
 

@@ -180,6 +180,7 @@ Friend Class frmSimWindow
                         txtEquation.LoadFile(FileName, RichTextBoxStreamType.PlainText)
                         Spec_Text_after_Load_or_Save = txtEquation.Text
                         txtResult.Text = "" : txtResultText_is_not_Empty = False
+                        Current_Sim_Result = 0
                         mnuSaveOutput.Enabled = False
                         mnuPrintOutput.Enabled = False
                         Rqmts_Spec_File_Name = FileName
@@ -264,7 +265,7 @@ Friend Class frmSimWindow
         Else
             Me.Text = " " + Rqmts_Spec_File_Name + Rd_only(Rqmts_Spec_File_Name)
         End If
-        g.Dispose()
+        g.Dispose() : font1.Dispose()
     End Sub
 
     Private Sub frmSimWindow_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
@@ -794,9 +795,9 @@ Err_Handler:
         cmdDoIt.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer))
     End Sub
     ''' <summary>
-    ''' Returns True only when the user picks Cancel. Unchanged text, Yes and No all return False
-    ''' and let the caller go on. Yes saves through mnuSave_Click, which asks for a name when the
-    ''' spec has none.
+    ''' Returns True when the user picks Cancel, or Yes and the save is cancelled or fails.
+    ''' Unchanged text, No and a saved Yes return False and let the caller go on. Yes saves through
+    ''' mnuSave_Click, which asks for a name when the spec has none.
     ''' </summary>
     Private Function Save_Changes_Query() As Boolean
         Dim cancel As Boolean = False
@@ -807,6 +808,7 @@ Err_Handler:
             Dim answer As Short = MsgBox("Save changes to Input Specification?", MsgBoxStyle.YesNoCancel, " Simulation")
             If answer = MsgBoxResult.Yes Then
                 Call mnuSave_Click(mnuSave, New System.EventArgs())
+                cancel = Not Spec_Text_after_Load_or_Save = txtEquation.Text
             ElseIf answer = MsgBoxResult.No Then
             ElseIf answer = MsgBoxResult.Cancel Then
                 cancel = True
@@ -936,6 +938,7 @@ Err_Handler:
         ' the next page starts at the beginning of a line.
         e.Graphics.MeasureString(Mid(s1, l + 1), aFont, New SizeF(printWidth, printHeight), sf, charsFitted, linesFilled)
         e.Graphics.DrawString(Mid(s1, l + 1), aFont, Brushes.Black, rectP1, sf)
+        aFont.Dispose() : sf.Dispose()
         ' Example: with 5000 characters and 3000 fitting on page one, l becomes 3000 and another
         ' page follows. Page two draws from character 3001 and fits the remaining 2000. l then
         ' reaches 5000 and is reset for the next job.

@@ -86,15 +86,16 @@ Open_Error:
         ' to the next page.
         strformat = New StringFormat(StringFormatFlags.LineLimit)
         Text = txtHelp.Text
-        ' The selection is printed only when the print dialog allowed it, which needs a non-empty
-        ' selection.
-        If PrintDialog1.AllowSelection = True And txtHelp.SelectionLength > 0 Then _
+        ' The selection is printed only when it is non-empty and picked as the range in the print
+        ' dialog.
+        If PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.Selection And txtHelp.SelectionLength > 0 Then _
             Text = txtHelp.SelectedText
 
         ' Mid is 1-based, hence the +1. Counts the characters that fit on this page, e.g. 3000 a
         ' page for 7000 characters gives pages of 3000, 3000 and 1000.
         e.Graphics.MeasureString(Mid(Text, N_Used_Characters + 1), PrintFont, New SizeF(width, temp), strformat, N_Fitted_Characters, N_Used_Lines)
         e.Graphics.DrawString(Mid(Text, N_Used_Characters + 1), PrintFont, Brushes.Black, PrintArea, strformat)
+        PrintFont.Dispose() : strformat.Dispose()
         N_Used_Characters = N_Used_Characters + N_Fitted_Characters
         If N_Used_Characters < Text.Length Then
             e.HasMorePages = True
@@ -110,7 +111,7 @@ Open_Error:
     Private Sub txtHelp_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtHelp.MouseUp
         If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
             CopyToolStripMenuItem.Enabled = txtHelp.SelectionLength > 0
-            ContextMenuStrip1.Show()
+            ContextMenuStrip1.Show(txtHelp, eventArgs.Location)
         End If
     End Sub
 

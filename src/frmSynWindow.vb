@@ -129,6 +129,7 @@ Friend Class frmSynWindow
                         txtEquation.LoadFile(FileName, RichTextBoxStreamType.PlainText)
                         Spec_Text_after_Load_or_Save = txtEquation.Text
                         txtResult.Text = "" : txtResultText_is_not_Empty = False
+                        Current_Syn_Result = 0
                         mnuSaveOutput.Enabled = False
                         mnuPrintOutput.Enabled = False
                         Rqmts_Spec_File_Name = FileName
@@ -181,13 +182,14 @@ Friend Class frmSynWindow
 
     Private Sub Update_Form_Caption()
         Dim g As Graphics = Me.CreateGraphics
-        Dim size1 As SizeF = g.MeasureString(" " + Rqmts_Spec_File_Name + Rd_only(Rqmts_Spec_File_Name), New Font("Arial", 9.75, FontStyle.Bold))
+        Dim font1 As New Font("Arial", 9.75, FontStyle.Bold)
+        Dim size1 As SizeF = g.MeasureString(" " + Rqmts_Spec_File_Name + Rd_only(Rqmts_Spec_File_Name), font1)
         If size1.Width >= Me.Width - 105 Then
             Me.Text = " " + Mid(Rqmts_Spec_File_Name, InStrRev(Rqmts_Spec_File_Name, "\") + 1) + Rd_only(Rqmts_Spec_File_Name)
         Else
             Me.Text = " " + Rqmts_Spec_File_Name + Rd_only(Rqmts_Spec_File_Name)
         End If
-        g.Dispose()
+        g.Dispose() : font1.Dispose()
     End Sub
 
     Private Sub frmSynWindow_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
@@ -598,7 +600,7 @@ Err_Handler:
     End Sub
 
     ''' <summary>
-    ''' True only when the user picks Cancel.
+    ''' True when the user picks Cancel, or Yes and the save is cancelled or fails.
     ''' </summary>
     Private Function Save_Changes_Query() As Boolean
         Dim cancel As Boolean = False
@@ -607,6 +609,7 @@ Err_Handler:
             Dim answer As Short = MsgBox("Save changes to Input Specification?", MsgBoxStyle.YesNoCancel, " Synthesis")
             If answer = MsgBoxResult.Yes Then
                 Call mnuSave_Click(mnuSave, Nothing)
+                cancel = Not Spec_Text_after_Load_or_Save = txtEquation.Text
             ElseIf answer = MsgBoxResult.Cancel Then
                 cancel = True
             End If
@@ -682,6 +685,7 @@ Err_Handler:
         End If
         e.Graphics.MeasureString(Mid(s1, l + 1), aFont, New SizeF(printWidth, printHeight), sf, charsFitted, linesFilled)
         e.Graphics.DrawString(Mid(s1, l + 1), aFont, Brushes.Black, rectP1, sf)
+        aFont.Dispose() : sf.Dispose()
         l += charsFitted
         If l < s1.Length Then
             e.HasMorePages = True

@@ -33,6 +33,13 @@ Friend Module Harness
         Return Process.Start(info)
     End Function
 
+    ''' <summary>
+    ''' A window's member, also a Friend one, such as its controls and print document.
+    ''' </summary>
+    Function Member(frm As Form, name As String) As Object
+        Return frm.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
+    End Function
+
     Function Spec_File(text As String) As String
         Dim path As String = IO.Path.GetTempFileName()
         IO.File.WriteAllText(path, text)

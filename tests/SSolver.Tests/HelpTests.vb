@@ -21,6 +21,48 @@ Public Class HelpTests
     End Sub
 
     ''' <summary>
+    ''' With a few characters of a long text selected, All and 2 copies are picked in the print
+    ''' dialog: every page is printed, and the document takes the copies.
+    ''' </summary>
+    <Theory>
+    <InlineData(GetType(frmBoolHelp))>
+    <InlineData(GetType(frmPermHelp))>
+    <InlineData(GetType(frmRandHelp))>
+    <InlineData(GetType(frmSimHelp))>
+    <InlineData(GetType(frmSynHelp))>
+    <InlineData(GetType(frmSS_Overview))>
+    Public Sub Print_follows_the_range_and_copies_picked_in_the_dialog(window As Type)
+        Dim frm As Form = Activator.CreateInstance(window)
+        frm.Show()
+        Dim help As RichTextBox = Member(frm, "txtHelp")
+        help.Text = String.Join(vbCrLf, Linq.Enumerable.Repeat(help.Lines(0), 200))
+        help.Select(0, 5)
+        Dim document As Drawing.Printing.PrintDocument = Member(frm, "PrintDocument1")
+        Dim preview As New Drawing.Printing.PreviewPrintController
+        document.PrintController = preview
+        Dim pick As New Timer With {.Interval = 100}
+        AddHandler pick.Tick, Sub()
+                                  For Each dialog As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
+                                      If dialog.Modal Then
+                                          For Each group As Control In dialog.Controls
+                                              For Each field As Control In group.Controls
+                                                  If field.Text = "&All" Then CType(field, RadioButton).Checked = True
+                                                  If TypeOf field Is NumericUpDown Then CType(field, NumericUpDown).Value = 2
+                                              Next
+                                          Next
+                                          dialog.AcceptButton.PerformClick()
+                                      End If
+                                  Next
+                              End Sub
+        pick.Start()
+        CType(Member(frm, "mnuPrint"), ToolStripMenuItem).PerformClick()
+        pick.Dispose()
+        frm.Dispose()
+        Assert.True(preview.GetPreviewPageInfo().Length > 1)
+        Assert.Equal(2S, document.PrinterSettings.Copies)
+    End Sub
+
+    ''' <summary>
     ''' Runs open with a $BROWSER stand-in and returns the address that reached it.
     ''' </summary>
     Private Shared Function Opened(open As Action) As String

@@ -3,10 +3,6 @@ Public Class PrintTests
         Start()
     End Sub
 
-    Private Shared Function Member(frm As Form, name As String) As Object
-        Return frm.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
-    End Function
-
     ''' <summary>
     ''' Prints the output box through the window's Print Output item into a preview, answering the
     ''' print dialog with OK, and returns the number of pages.

@@ -3,15 +3,11 @@ Public Class SaveTests
         Start()
     End Sub
 
-    <Theory>
-    <InlineData(GetType(frmBoolWindow))>
-    <InlineData(GetType(frmRandWindow))>
-    <InlineData(GetType(frmSimWindow))>
-    <InlineData(GetType(frmSynWindow))>
-    Public Sub A_failed_save_of_the_output_is_reported_and_the_window_stays(window As Type)
-        Dim frm As Object = Activator.CreateInstance(window)
-        frm.Show()
-        frm.CommonDialog1Save.FileName = "/proc/x.txt"
+    ''' <summary>
+    ''' Runs act while a timer answers each modal dialog with its accept button, and returns the
+    ''' texts of the message boxes shown.
+    ''' </summary>
+    Private Shared Function Answered(act As Action) As List(Of String)
         Dim shown As New List(Of String)
         Dim answer As New Timer With {.Interval = 100}
         AddHandler answer.Tick, Sub()
@@ -24,10 +20,41 @@ Public Class SaveTests
                                     Next
                                 End Sub
         answer.Start()
-        frm.mnuSaveOutput.Enabled = True
-        frm.mnuSaveOutput.PerformClick()
+        act()
         answer.Dispose()
+        Return shown
+    End Function
+
+    <Theory>
+    <InlineData(GetType(frmBoolWindow))>
+    <InlineData(GetType(frmRandWindow))>
+    <InlineData(GetType(frmSimWindow))>
+    <InlineData(GetType(frmSynWindow))>
+    Public Sub A_failed_save_of_the_output_is_reported_and_the_window_stays(window As Type)
+        Dim frm As Object = Activator.CreateInstance(window)
+        frm.Show()
+        frm.CommonDialog1Save.FileName = "/proc/x.txt"
+        frm.mnuSaveOutput.Enabled = True
+        Dim shown As List(Of String) = Answered(Sub() frm.mnuSaveOutput.PerformClick())
         frm.Dispose()
         Assert.StartsWith("Save Error: ", Assert.Single(shown))
+    End Sub
+
+    ''' <summary>
+    ''' Yes to "Save changes", then a save that fails: New stops, and the edits stay.
+    ''' </summary>
+    <Theory>
+    <InlineData(GetType(frmBoolWindow))>
+    <InlineData(GetType(frmSimWindow))>
+    <InlineData(GetType(frmSynWindow))>
+    Public Sub New_keeps_the_edits_when_saving_them_fails(window As Type)
+        Dim frm As Object = Activator.CreateInstance(window)
+        frm.Show()
+        frm.txtEquation.Text = "edited"
+        frm.CommonDialog1Save.FileName = "/proc/x.txt"
+        Dim shown As List(Of String) = Answered(Sub() frm.mnuNew.PerformClick())
+        Assert.Equal("edited", frm.txtEquation.Text)
+        frm.Dispose()
+        Assert.StartsWith("Save Error: ", shown(shown.Count - 1))
     End Sub
 End Class
