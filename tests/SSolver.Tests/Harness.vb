@@ -34,6 +34,21 @@ Friend Module Harness
     End Function
 
     ''' <summary>
+    ''' Runs act while a timer hands each modal dialog that opens to answer.
+    ''' </summary>
+    Sub Answering(act As Action, answer As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each dialog As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
+                                       If dialog.Modal Then answer(dialog)
+                                   Next
+                               End Sub
+        timer.Start()
+        act()
+        timer.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' A window's member, also a Friend one, such as its controls and print document.
     ''' </summary>
     Function Member(frm As Form, name As String) As Object

@@ -40,23 +40,16 @@ Public Class HelpTests
         Dim document As Drawing.Printing.PrintDocument = Member(frm, "PrintDocument1")
         Dim preview As New Drawing.Printing.PreviewPrintController
         document.PrintController = preview
-        Dim pick As New Timer With {.Interval = 100}
-        AddHandler pick.Tick, Sub()
-                                  For Each dialog As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
-                                      If dialog.Modal Then
-                                          For Each group As Control In dialog.Controls
-                                              For Each field As Control In group.Controls
-                                                  If field.Text = "&All" Then CType(field, RadioButton).Checked = True
-                                                  If TypeOf field Is NumericUpDown Then CType(field, NumericUpDown).Value = 2
-                                              Next
-                                          Next
-                                          dialog.AcceptButton.PerformClick()
-                                      End If
-                                  Next
-                              End Sub
-        pick.Start()
-        CType(Member(frm, "mnuPrint"), ToolStripMenuItem).PerformClick()
-        pick.Dispose()
+        Answering(AddressOf CType(Member(frm, "mnuPrint"), ToolStripMenuItem).PerformClick,
+                  Sub(dialog)
+                      For Each group As Control In dialog.Controls
+                          For Each field As Control In group.Controls
+                              If field.Text = "&All" Then CType(field, RadioButton).Checked = True
+                              If TypeOf field Is NumericUpDown Then CType(field, NumericUpDown).Value = 2
+                          Next
+                      Next
+                      dialog.AcceptButton.PerformClick()
+                  End Sub)
         frm.Dispose()
         Assert.True(preview.GetPreviewPageInfo().Length > 1)
         Assert.Equal(2S, document.PrinterSettings.Copies)

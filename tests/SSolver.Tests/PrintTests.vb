@@ -10,17 +10,9 @@ Public Class PrintTests
     Private Shared Function Print_Output(frm As Form) As Integer
         Dim preview As New Drawing.Printing.PreviewPrintController
         CType(Member(frm, "PrintDocument1"), Drawing.Printing.PrintDocument).PrintController = preview
-        Dim accept As New Timer With {.Interval = 100}
-        AddHandler accept.Tick, Sub()
-                                    For Each dialog As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
-                                        If dialog.Modal Then dialog.DialogResult = DialogResult.OK
-                                    Next
-                                End Sub
-        accept.Start()
         Dim item As ToolStripMenuItem = Member(frm, "mnuPrintOutput")
         item.Enabled = True
-        item.PerformClick()
-        accept.Dispose()
+        Answering(AddressOf item.PerformClick, Sub(dialog) dialog.DialogResult = DialogResult.OK)
         Return preview.GetPreviewPageInfo().Length
     End Function
 

@@ -4,24 +4,16 @@ Public Class SaveTests
     End Sub
 
     ''' <summary>
-    ''' Runs act while a timer answers each modal dialog with its accept button, and returns the
-    ''' texts of the message boxes shown.
+    ''' Runs act, answering each modal dialog with its accept button, and returns the texts of the
+    ''' message boxes shown.
     ''' </summary>
     Private Shared Function Answered(act As Action) As List(Of String)
         Dim shown As New List(Of String)
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick, Sub()
-                                    For Each dialog As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
-                                        If dialog.Modal Then
-                                            Dim text As Reflection.FieldInfo = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                            If text IsNot Nothing Then shown.Add(text.GetValue(dialog))
-                                            dialog.AcceptButton.PerformClick()
-                                        End If
-                                    Next
-                                End Sub
-        answer.Start()
-        act()
-        answer.Dispose()
+        Answering(act, Sub(dialog)
+                           Dim text As Reflection.FieldInfo = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                           If text IsNot Nothing Then shown.Add(text.GetValue(dialog))
+                           dialog.AcceptButton.PerformClick()
+                       End Sub)
         Return shown
     End Function
 
