@@ -256,15 +256,15 @@ Module BEQ_DIS
             ' output's vector length.
             For loop_ctr1 = 1 To bq_SYMBOL_CTR + 1
                 bq_set_col_mgr((NOT_OP_LEN(spec.OPERATOR_FORMAT) + 2), bq_text_io_col)
-                bq_put_mgr(bq_Source(3 + loop_ctr1).Name_, bq_text_io_col)
+                bq_put_mgr(bq_Source(xstimFirstMinus1 + loop_ctr1).Name_, bq_text_io_col)
                 bq_set_col_mgr((NOT_OP_LEN(spec.OPERATOR_FORMAT) + 2 + Largest_Name_ + 2), bq_text_io_col)
                 ctr1 = 0
-                For ctr4 = 1 To bq_Source(39).Vector_length
+                For ctr4 = 1 To bq_Source(OUT_sig).Vector_length
                     If ctr1 = 4 Then
                         bq_put_mgr(" ", bq_text_io_col)
                         ctr1 = 0
                     End If
-                    bq_put_mgr(Level_to_String(bq_Source(3 + loop_ctr1).Vector(ctr4)), bq_text_io_col)
+                    bq_put_mgr(Level_to_String(bq_Source(xstimFirstMinus1 + loop_ctr1).Vector(ctr4)), bq_text_io_col)
                     ctr1 = ctr1 + 1
                 Next ctr4
                 l = ";"
@@ -303,15 +303,15 @@ Module BEQ_DIS
                 If local_string = "not " Then local_string = "not_"
                 bq_put_mgr((" " & local_string), bq_text_io_col)
             End If
-            bq_put_mgr(bq_Source(39).Name_, bq_text_io_col)
+            bq_put_mgr(bq_Source(OUT_sig).Name_, bq_text_io_col)
             bq_set_col_mgr((NOT_OP_LEN(spec.OPERATOR_FORMAT) + 2 + Largest_Name_ + 2), bq_text_io_col)
             ctr1 = 0
-            For ctr4 = 1 To bq_Source(39).Vector_length
+            For ctr4 = 1 To bq_Source(OUT_sig).Vector_length
                 If ctr1 = 4 Then
                     bq_put_mgr(" ", bq_text_io_col)
                     ctr1 = 0
                 End If
-                bq_put_mgr(Level_to_String(bq_Source(39).Vector(ctr4)), bq_text_io_col)
+                bq_put_mgr(Level_to_String(bq_Source(OUT_sig).Vector(ctr4)), bq_text_io_col)
                 ctr1 = ctr1 + 1
             Next ctr4
 
@@ -332,7 +332,7 @@ Module BEQ_DIS
         Dim l As String
         Dim in_str As String
         Dim ctr1 As Integer
-        Dim bit_zero_ As Boolean
+        Dim first_term_ As Boolean
         Dim first_var_ As Boolean
         Dim bit_done_ As Boolean
         Dim bit_position As Integer
@@ -370,15 +370,15 @@ Module BEQ_DIS
 
             Else
 
-                bit_zero_ = True
+                first_term_ = True
                 For ctr1 = 1 To InArray_LineNumber
                     ' Cube lines are handled only after the ".p" line and up to ".e". Header lines
                     ' before ".p" are skipped.
                     If Left(Input_Array(ctr1), 2) = ".e" Then Exit For
                     If bit_done_ Then
 
-                        If bit_zero_ Then
-                            bit_zero_ = False
+                        If first_term_ Then
+                            first_term_ = False
                         Else
                             l = ""
                             bq_put_line_mgr((l), bq_text_io_col)
@@ -439,21 +439,21 @@ Module BEQ_DIS
             ' # BUILD SUM OF MIN TERMS STRING FROM MIN TERMS AND BITS #
             ' #########################################################
 
-            bit_zero_ = True
+            first_term_ = True
             For ctr1 = 1 To bq_MIN_TERM_CTR
 
                 ' A zero mask holds no variables and gives no term. Mask bits mark which variables
                 ' appear, and the same bit in bq_MIN_TERM_BITS picks true or complemented form.
                 If bq_MIN_TERM_MASK(ctr1) <> 0 Then
 
-                    If Not bit_zero_ Then
+                    If Not first_term_ Then
 
                         l = ""
                         bq_put_line_mgr((l), bq_text_io_col)
                         bq_set_col_mgr((bq_Eqn_TTable_count_width + 1 + NOT_OP_LEN(spec.OPERATOR_FORMAT) + Len(bq_FUNCTION_NAME)), bq_text_io_col)
                         bq_put_mgr(OR_OP(spec.OPERATOR_FORMAT) & " ", bq_text_io_col)
                     Else
-                        bit_zero_ = False
+                        first_term_ = False
                     End If
 
                     first_var_ = True

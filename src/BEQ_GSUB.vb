@@ -203,7 +203,7 @@ Module BEQ_GSUB
 
 
         Dim i As Integer
-        Dim equals_seen As Boolean
+        Dim semicolon_seen As Boolean
         Dim ch As String = ""
 
         Dim j As Integer
@@ -295,7 +295,7 @@ Module BEQ_GSUB
             'get the whole line (and any following equations)
 
             bq_Equation_input = True
-            equals_seen = False
+            semicolon_seen = False
             SKIP_LEADING_SPACES_and_TABS(spec, False, False, False)
             spec.starting_line = spec.curr_line
 
@@ -309,7 +309,7 @@ Module BEQ_GSUB
 
                 'the following puts the spaces
                 'the first spaces are inserted and the last spaces can be deleted
-                If Not equals_seen Then
+                If Not semicolon_seen Then
                     'get the left side of the equation
                     Equation_line = Equation_line & ch
 
@@ -317,7 +317,7 @@ Module BEQ_GSUB
                     ' needed. Only then does the trailing part begin.
                     If ch = ";" Then
                         'there may be more equations
-                        equals_seen = True
+                        semicolon_seen = True
                     End If
 
                 Else
@@ -409,9 +409,7 @@ on_error:
             Exit Sub
         End If
 
-        Dim s As String
-        s = " " & message
-        bq_put_line_mgr(s, bq_text_io_col)
+        bq_put_line_mgr(" " & message, bq_text_io_col)
         bq_ERROR_COUNT = bq_ERROR_COUNT + 1
 
     End Sub
@@ -512,7 +510,7 @@ on_error:
 
         ' A word may hold 32 characters. A 33rd reports the error and raises 2000, which ends the
         ' read.
-        For i = 1 To 32 + 1
+        For i = 1 To Word_Length_max + 1
             ch = GET_NEXT_CHAR(spec, True, False, True, False)
 
             If spec.end_of_string Then Exit For
@@ -567,8 +565,8 @@ on_error:
                 If delim_bit Then Exit For
             End If
 
-            If i > 32 Then
-                bq_PUT_ERROR_AT_LINE(spec, "Word is > " & 32 & " characters", bq_ERROR_COUNT, bq_text_io_col)
+            If i > Word_Length_max Then
+                bq_PUT_ERROR_AT_LINE(spec, "Word is > " & Word_Length_max & " characters", bq_ERROR_COUNT, bq_text_io_col)
                 Err.Raise(2000, "Test_err2", "Close_and_Quit")
                 'make the end of word
                 BACKUP_CHAR(spec, 1, True)

@@ -10,15 +10,15 @@ Module BEQ_Main
         On Error GoTo errhandler
 
         Dim bq_ERROR_COUNT As Integer = 0
-        Dim bq_NEXT_WORD As String
-        Dim bq_MINIMIZED_EQN As String = ""
-        Dim bq_NEW_MIN_TERM As Boolean = False
-        Dim bq_PPPPP As String = ""
+        Dim bq_BOOLEAN_OPERATOR_INTERNAL As String
+        Dim bq_FUNCTION_NAME_ASSIGN As String = ""
+        Dim bq_FUNCTION_NAME_1_ACTIVE As Boolean = False
+        Dim bq_FUNCTION_NAME As String = ""
         Dim bq_NEXT_Eqn_spec As SpecRecord
-        Dim bq_TERM As String
-        Dim bq_SYMBOL_ARRAY(20) As SByte
+        Dim bq_NEXT_WORD As String
+        Dim bq_SORT_SYMBOL_Order(20) As SByte
         Dim TT_list_array(40) As SrcRecord
-        Dim bq_SYMBOL_NAME_ARRAY(20) As String
+        Dim bq_SYMBOL_ARRAY(20) As String
         ' -1 means no symbols yet, and the variable count is always bq_SYMBOL_CTR + 1. For
         ' example, a value of 2 means three variables.
         Dim bq_SYMBOL_CTR As SByte = -1
@@ -29,9 +29,9 @@ Module BEQ_Main
         Dim bq_ROW_SPECIFIED_BY_TT_ROW_Q(1023) As Integer
         Dim bq_cannot_minimize_message As String
 
-        bq_NEXT_WORD = ""
+        bq_BOOLEAN_OPERATOR_INTERNAL = ""
         bq_NEXT_Eqn_spec = spec
-        bq_TERM = ""
+        bq_NEXT_WORD = ""
         bq_cannot_minimize_message = ""
 
         Dim comment_line As Boolean = False
@@ -49,16 +49,16 @@ Module BEQ_Main
             Dim trial_spec As SpecRecord = spec
             ' Only the running total is tested, and only at each ";". A nonzero total there
             ' reports the error and leaves BEQ without processing any further line.
-            Dim paten_count = 0
+            Dim paren_count = 0
             Dim bq_message As String
             While Not trial_spec.end_of_string
                 GET_NEXT_CHAR(trial_spec, True, False, True, False)
                 If trial_spec.next_char = "(" Then
-                    paten_count += 1
+                    paren_count += 1
                 ElseIf trial_spec.next_char = ")" Then
-                    paten_count -= 1
+                    paren_count -= 1
                 ElseIf trial_spec.next_char = ";" Then
-                    If paten_count = 0 Then
+                    If paren_count = 0 Then
                     Else
                         bq_message = "parenthesis mismatch in expression ending"
                         bq_PUT_ERROR_AT_LINE(trial_spec, bq_message, bq_ERROR_COUNT, bq_text_io_col)
@@ -73,9 +73,9 @@ Module BEQ_Main
             TT_list = False
 
             bq_input = GET_NEXT_Equation_or_COMMENT_line(spec, _
-                    bq_NEXT_WORD, _
+                    bq_BOOLEAN_OPERATOR_INTERNAL, _
                     bq_ERROR_COUNT, _
-                    bq_TERM, _
+                    bq_NEXT_WORD, _
                     bq_text_io_col, _
                     comment_line, _
                     equation_line, _
@@ -124,19 +124,19 @@ Module BEQ_Main
                     ' holds the word read just before first_word.
                     While Not .end_of_string
 
-                        bq_GET_NEXT_WORD(curr_word, bq_NEXT_WORD, bq_ERROR_COUNT, _
-                         bq_TERM, bq_text_io_col, False, False)
+                        bq_GET_NEXT_WORD(curr_word, bq_BOOLEAN_OPERATOR_INTERNAL, bq_ERROR_COUNT, _
+                         bq_NEXT_WORD, bq_text_io_col, False, False)
 
 
                         first_word = .next_word
 
                         ' "(" may be followed only by an operand or "not". Errors here are only
                         ' counted, and the scan goes on so every one on the line is reported.
-                        If second_word = "(" And BOOLEAN_OPERATOR(first_word, bq_NEXT_WORD) And Not bq_NEXT_WORD = "not" Then
+                        If second_word = "(" And BOOLEAN_OPERATOR(first_word, bq_BOOLEAN_OPERATOR_INTERNAL) And Not bq_BOOLEAN_OPERATOR_INTERNAL = "not" Then
                             bq_err_message = "" & Chr(34) & "(" & Chr(34) & " is followed by Boolean operator " & Chr(34) & first_word & Chr(34) & ""
                             bq_PUT_ERROR_AT_LINE(curr_word, bq_err_message, bq_ERROR_COUNT, bq_text_io_col)
 
-                        ElseIf BOOLEAN_OPERATOR(second_word, bq_NEXT_WORD) _
+                        ElseIf BOOLEAN_OPERATOR(second_word, bq_BOOLEAN_OPERATOR_INTERNAL) _
                                  And (first_word = ")") Then
                             bq_err_message = "Boolean operator " & Chr(34) & second_word & Chr(34) & " is followed by " & Chr(34) & ")" & Chr(34)
                             bq_PUT_ERROR_AT_LINE(curr_word, bq_err_message, bq_ERROR_COUNT, bq_text_io_col)
@@ -147,14 +147,14 @@ Module BEQ_Main
                     End While
                 End With
                 BUILD_SYMBOL_TABLE_EQN(bq_NEXT_Eqn_spec, _
-                                   bq_NEXT_WORD, _
+                                   bq_BOOLEAN_OPERATOR_INTERNAL, _
                                    bq_ERROR_COUNT, _
-                                   bq_PPPPP, _
-                                   bq_NEW_MIN_TERM, _
-                                   bq_MINIMIZED_EQN, _
-                                   bq_TERM, _
+                                   bq_FUNCTION_NAME, _
+                                   bq_FUNCTION_NAME_1_ACTIVE, _
+                                   bq_FUNCTION_NAME_ASSIGN, _
+                                   bq_NEXT_WORD, _
+                                   bq_SORT_SYMBOL_Order, _
                                    bq_SYMBOL_ARRAY, _
-                                   bq_SYMBOL_NAME_ARRAY, _
                                    bq_SYMBOL_CTR, _
                                    bq_text_io_col, _
                                    bq_TRUTH_TABLE, _
@@ -174,11 +174,11 @@ Module BEQ_Main
                 ' are ByRef, so they name the same variable. Skipping past "=" through the first
                 ' argument therefore also positions the parser that reads through the fourth.
                 BUILD_TRUTH_TABLE_FROM_EQN(bq_NEXT_Eqn_spec, _
-                              bq_NEXT_WORD, _
+                              bq_BOOLEAN_OPERATOR_INTERNAL, _
                               bq_ERROR_COUNT, _
                               bq_NEXT_Eqn_spec, _
-                              bq_TERM, _
-                              bq_SYMBOL_NAME_ARRAY, _
+                              bq_NEXT_WORD, _
+                              bq_SYMBOL_ARRAY, _
                               bq_SYMBOL_CTR, _
                               bq_text_io_col, _
                               bq_TRUTH_TABLE, _
@@ -187,14 +187,14 @@ Module BEQ_Main
 
 
                 BUILD_SYMBOL_TABLE_TT(bq_NEXT_Eqn_spec, _
-                              bq_NEXT_WORD, _
+                              bq_BOOLEAN_OPERATOR_INTERNAL, _
                               bq_ERROR_COUNT, _
-                              bq_PPPPP, _
-                              bq_NEW_MIN_TERM, _
-                              bq_MINIMIZED_EQN, _
-                              bq_SYMBOL_ARRAY, _
+                              bq_FUNCTION_NAME, _
+                              bq_FUNCTION_NAME_1_ACTIVE, _
+                              bq_FUNCTION_NAME_ASSIGN, _
+                              bq_SORT_SYMBOL_Order, _
                               TT_list_array, _
-                              bq_SYMBOL_NAME_ARRAY, _
+                              bq_SYMBOL_ARRAY, _
                               bq_SYMBOL_CTR, _
                               bq_text_io_col, _
                               bq_TRUTH_TABLE, _
@@ -206,11 +206,11 @@ Module BEQ_Main
                                       Description:="Close_and_Quit")
                 BUILD_TRUTH_TABLE_FROM_TT(bq_NEXT_Eqn_spec, _
                                           bq_ERROR_COUNT, _
-                                          bq_PPPPP, _
-                                          bq_NEW_MIN_TERM, _
-                                          bq_SYMBOL_ARRAY, _
+                                          bq_FUNCTION_NAME, _
+                                          bq_FUNCTION_NAME_1_ACTIVE, _
+                                          bq_SORT_SYMBOL_Order, _
                                           TT_list_array, _
-                                          bq_SYMBOL_NAME_ARRAY, _
+                                          bq_SYMBOL_ARRAY, _
                                           bq_SYMBOL_CTR, _
                                           bq_text_io_col, _
                                           bq_TRUTH_TABLE, _
@@ -226,9 +226,9 @@ Module BEQ_Main
             If equation_line Or TT_list Then
                 If bq_NEXT_Eqn_spec.TRUTH_TABLE_full Then
                     DISPLAY_TRUTH_TABLE_ful(bq_NEXT_Eqn_spec, _
-                                            bq_PPPPP, _
-                                            bq_NEW_MIN_TERM, _
-                             bq_SYMBOL_NAME_ARRAY, _
+                                            bq_FUNCTION_NAME, _
+                                            bq_FUNCTION_NAME_1_ACTIVE, _
+                             bq_SYMBOL_ARRAY, _
                              bq_SYMBOL_CTR, _
                              bq_text_io_col, _
                              bq_TRUTH_TABLE, _
@@ -259,7 +259,7 @@ Module BEQ_Main
                     bq_cannot_minimize_message = CHECK_ALL_01X(bq_TRUTH_TABLE, bq_TRUTH_TABLE_END)
                     If Not bq_cannot_minimize_message = "" Then
                     Else
-                        If bq_SYMBOL_CTR + 1 <= 0 Then
+                        If bq_SYMBOL_CTR + 1 <= bq_SYMBOLS_MAX_QM Then
 
                             BUILD_MIN_TERM_LIST_FROM_TRUTH_TABLE(bq_SYMBOL_CTR, _
                                                                  bq_TRUTH_TABLE, _
@@ -270,9 +270,9 @@ Module BEQ_Main
                     End If
 
                     Espresso_MINIMIZE(bq_NEXT_Eqn_spec, _
-                                       bq_PPPPP, _
-                                       bq_NEW_MIN_TERM, _
-                                       bq_SYMBOL_NAME_ARRAY, _
+                                       bq_FUNCTION_NAME, _
+                                       bq_FUNCTION_NAME_1_ACTIVE, _
+                                       bq_SYMBOL_ARRAY, _
                                        bq_SYMBOL_CTR, _
                                        bq_TRUTH_TABLE, _
                                        bq_TRUTH_TABLE_END, _
@@ -280,10 +280,10 @@ Module BEQ_Main
 
                     DISPLAY_MIN_TERMS(bq_NEXT_Eqn_spec, _
                                       False, _
-                                      bq_PPPPP, _
-                                      bq_NEW_MIN_TERM, _
-                                      bq_MINIMIZED_EQN, _
-                                      bq_SYMBOL_NAME_ARRAY, _
+                                      bq_FUNCTION_NAME, _
+                                      bq_FUNCTION_NAME_1_ACTIVE, _
+                                      bq_FUNCTION_NAME_ASSIGN, _
+                                      bq_SYMBOL_ARRAY, _
                                       bq_SYMBOL_CTR, _
                                       bq_text_io_col, _
                                       bq_cannot_minimize_message)
@@ -297,7 +297,7 @@ Module BEQ_Main
 
                     ' The table is complemented in place so the minimizer works on the inverse
                     ' function; it is complemented back below.
-                    COMPLEMENT_TRUTH_TABLE(bq_NEW_MIN_TERM, _
+                    COMPLEMENT_TRUTH_TABLE(bq_FUNCTION_NAME_1_ACTIVE, _
                    bq_TRUTH_TABLE, _
                    bq_TRUTH_TABLE_END)
 
@@ -305,7 +305,7 @@ Module BEQ_Main
                     If Not bq_cannot_minimize_message = "" Then
                     Else
 
-                        If bq_SYMBOL_CTR + 1 <= 0 Then
+                        If bq_SYMBOL_CTR + 1 <= bq_SYMBOLS_MAX_QM Then
 
                             BUILD_MIN_TERM_LIST_FROM_TRUTH_TABLE(bq_SYMBOL_CTR, _
                                                                  bq_TRUTH_TABLE, _
@@ -318,27 +318,26 @@ Module BEQ_Main
                     ' True goes where the plain minimization passes equation_line, so the
                     ' complemented result is handled as for an equation even when the input was a
                     ' truth-table list.
-                    Dim bq_force_SPEC_SPEC_CUBES_standard_output_options As Boolean = True
                     Espresso_MINIMIZE(bq_NEXT_Eqn_spec, _
-                                       bq_PPPPP, _
-                                       bq_NEW_MIN_TERM, _
-                                       bq_SYMBOL_NAME_ARRAY, _
+                                       bq_FUNCTION_NAME, _
+                                       bq_FUNCTION_NAME_1_ACTIVE, _
+                                       bq_SYMBOL_ARRAY, _
                                        bq_SYMBOL_CTR, _
                                        bq_TRUTH_TABLE, _
                                        bq_TRUTH_TABLE_END, _
-                                       bq_force_SPEC_SPEC_CUBES_standard_output_options)
+                                       True)
                     DISPLAY_MIN_TERMS(bq_NEXT_Eqn_spec, _
                                       False, _
-                                      bq_PPPPP, _
-                                      bq_NEW_MIN_TERM, _
-                                      bq_MINIMIZED_EQN, _
-                                      bq_SYMBOL_NAME_ARRAY, _
+                                      bq_FUNCTION_NAME, _
+                                      bq_FUNCTION_NAME_1_ACTIVE, _
+                                      bq_FUNCTION_NAME_ASSIGN, _
+                                      bq_SYMBOL_ARRAY, _
                                       bq_SYMBOL_CTR, _
                                       bq_text_io_col, _
                                       bq_cannot_minimize_message)
                     ' This restores the original table. Without it, the SYN output below would be
                     ' built from the inverted function.
-                    COMPLEMENT_TRUTH_TABLE(bq_NEW_MIN_TERM, _
+                    COMPLEMENT_TRUTH_TABLE(bq_FUNCTION_NAME_1_ACTIVE, _
                      bq_TRUTH_TABLE, _
                      bq_TRUTH_TABLE_END)
                     bq_put_line_mgr("", bq_text_io_col)
@@ -350,16 +349,16 @@ Module BEQ_Main
                 If bq_NEXT_Eqn_spec.SYN_SPEC Then
                     ' bq_SYMBOL_CTR + 1 is the variable count, so SYN output is refused from 11
                     ' variables up.
-                    If bq_SYMBOL_CTR + 1 > 10 Then
+                    If bq_SYMBOL_CTR + 1 > Number_of_Xstims_max Then
                         bq_put_line_mgr("A SYN Specification cannot be generated because", bq_text_io_col)
-                        bq_put_line_mgr("the number of variables exceeds the input signal limit (" & 10 & ") of SYN", bq_text_io_col)
+                        bq_put_line_mgr("the number of variables exceeds the input signal limit (" & Number_of_Xstims_max & ") of SYN", bq_text_io_col)
                     Else
                         DISPLAY_TRUTH_TABLE_SYN(bq_NEXT_Eqn_spec, _
                          equation_line, _
-                         bq_PPPPP, _
-                         bq_NEW_MIN_TERM, _
+                         bq_FUNCTION_NAME, _
+                         bq_FUNCTION_NAME_1_ACTIVE, _
                            TT_list_array, _
-                         bq_SYMBOL_NAME_ARRAY, _
+                         bq_SYMBOL_ARRAY, _
                          bq_SYMBOL_CTR, _
                          bq_text_io_col, _
                          bq_TRUTH_TABLE, _

@@ -184,7 +184,7 @@ Module BEQ_QM
     Private BITS_mta As Integer, MASK_mta As Integer
     'QUICK MC_CLUSKEY
     Private Sub FIND_PRIME_IMPLICANTS(ByRef bq_SYMBOL_CTR As SByte)
-        Dim one_bit_set As Boolean
+        Dim group_2_found As Boolean
         CHECK_MARK = False
         Do
             MTA_END = 0
@@ -212,15 +212,15 @@ Module BEQ_QM
                 For k = 1 To bq_MIN_TERM_CTR
                     If COUNT_ONES_ARRAY(bq_MIN_TERM_BITS(k)) = i Then
                         GROUP_1_FIRST = k
-                        one_bit_set = False
+                        group_2_found = False
                         For j = k To bq_MIN_TERM_CTR
                             If COUNT_ONES_ARRAY(bq_MIN_TERM_BITS(j)) = ONES_CNT_PLUS_1 Then
                                 GROUP_2_FIRST = j
-                                one_bit_set = True
+                                group_2_found = True
                                 Exit For
                             End If
                         Next j
-                        If one_bit_set Then Exit For
+                        If group_2_found Then Exit For
                     End If
                 Next k
                 For j = bq_MIN_TERM_CTR To 1 Step -1
@@ -311,17 +311,17 @@ Module BEQ_QM
         Next i
     End Sub
     Public Sub SYN_QM_MINIMIZE(ByRef spec As SpecRecord_h.SpecRecord)
-        Dim line As String, done As Boolean
-        Dim cur_line As Integer = 0, opd_eqn As Boolean, err_mask_ctr As Integer
-        Dim line_raw_cpy As String = "", opd_dependent As Boolean, case_statement_end As String = ""
-        Dim find_list(20) As SByte, equation_list(40) As SYN_SrcRecord_h.SrcRecord, tt_id_printed(20) As String
+        Dim operator_internal As String, done As Boolean
+        Dim cur_line As Integer = 0, opd_eqn As Boolean, inv_input_mask As Integer
+        Dim function_name As String = "", function_name_1_active As Boolean, function_name_assign As String = ""
+        Dim sort_symbol_order(20) As SByte, source_array(40) As SYN_SrcRecord_h.SrcRecord, symbol_array(20) As String
         ' symbol_ctr starts at -1 and ends as the highest symbol index. The 1024-row table matches
         ' the lookup arrays.
         Dim symbol_ctr As SByte = -1, truth_table_len As Integer, truth_table(1023) As SByte
-        Dim truth_table_end As Integer, err_mask_list(1023) As Integer, found_next_label As Boolean
-        Dim in_line As Integer = 1
+        Dim truth_table_end As Integer, truth_table_status(1023) As Integer, found_next_label As Boolean
+        Dim text_io_col As Integer = 1
 
-        line = "" : done = False : opd_eqn = False : case_statement_end = "" : found_next_label = False
+        operator_internal = "" : done = False : opd_eqn = False : function_name_assign = "" : found_next_label = False
 
         ' Any runtime error ends the method quietly, and the spec counts may then be only partly
         ' updated.
@@ -333,14 +333,14 @@ Module BEQ_QM
         REM ASSEMBLE ALL OPERANDS FOUND IN THE EQUATIONS INTO 1 LINE AND MINIMIZE THE EXPRESSION TO A SOP EXPRESSION
         REM ******************************************************************************************************************************
         If spec.app = apptool.SYN Then 'NOT SSOLVE THEN
-            BEQ_TT.BUILD_SYMBOL_TABLE_TT(spec, line, cur_line, line_raw_cpy, opd_dependent, case_statement_end _
-                                  , find_list, equation_list, tt_id_printed, symbol_ctr, in_line, truth_table, truth_table_end _
-                                  , err_mask_list)
+            BEQ_TT.BUILD_SYMBOL_TABLE_TT(spec, operator_internal, cur_line, function_name, function_name_1_active, function_name_assign _
+                                  , sort_symbol_order, source_array, symbol_array, symbol_ctr, text_io_col, truth_table, truth_table_end _
+                                  , truth_table_status)
 
             REM CREATE TRUTH TABLES
             REM **********************************
-            BEQ_TT.BUILD_TRUTH_TABLE_FROM_TT(spec, cur_line, line_raw_cpy, opd_dependent, find_list, equation_list, tt_id_printed _
-                              , symbol_ctr, in_line, truth_table, truth_table_end, err_mask_list, False)
+            BEQ_TT.BUILD_TRUTH_TABLE_FROM_TT(spec, cur_line, function_name, function_name_1_active, sort_symbol_order, source_array, symbol_array _
+                              , symbol_ctr, text_io_col, truth_table, truth_table_end, truth_table_status, False)
 
             REM IF VALID NO DON'T CARE VALUES OCCURED THEN MINIMIZE THE EQUATION
             REM ************************************************************************
@@ -357,7 +357,7 @@ Module BEQ_QM
                 If bq_MIN_TERM_MASK(i) <> 0 Then
                     ' Bits that are in the mask but 0 in BITS are complemented inputs. For
                     ' example, mask 101 with bits 001 adds 100.
-                    err_mask_ctr = err_mask_ctr Or (bq_MIN_TERM_MASK(i) And (Not bq_MIN_TERM_BITS(i)))
+                    inv_input_mask = inv_input_mask Or (bq_MIN_TERM_MASK(i) And (Not bq_MIN_TERM_BITS(i)))
                     ' This adds to whatever count the spec already holds, because only
                     ' inv_input_count is reset in this method.
                     spec.or_input_count = spec.or_input_count + 1
@@ -372,7 +372,7 @@ Module BEQ_QM
             Next i
             spec.inv_input_count = 0
             For i = 0 To 15
-                If bq_BIT_SET(i, err_mask_ctr) Then spec.inv_input_count = spec.inv_input_count + 1
+                If bq_BIT_SET(i, inv_input_mask) Then spec.inv_input_count = spec.inv_input_count + 1
             Next i
         Else
             Exit Sub

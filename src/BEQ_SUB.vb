@@ -103,7 +103,7 @@ Module BEQ_SUB
             'add next symbol to symbol table
             If bq_SYMBOL_CTR = 19 Then
                 bq_PUT_ERROR(spec, Chr(34) + in_str +
-                     Chr(34) + " exceeds the limit of " + CStr(20) +
+                     Chr(34) + " exceeds the limit of " + CStr(bq_SYMBOLS_MAX_ALL) +
                                                         " Variable names",
                     bq_ERROR_COUNT, bq_text_io_col)
                 Err.Raise(2000, "Test_err2", "Close_and_Quit")

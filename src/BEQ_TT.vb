@@ -11,11 +11,10 @@ Module BEQ_TT
         'begin procedure "SYMBOL_NAMES"
         bq_SYMBOL_CTR = -1
         SYN_Get_word.SKIP_LEADING_SPACES_and_TABS(spec, False, True, False)
-        Dim work_ln_new, work_ln_new_save As String
+        Dim work_ln_new As String
         ' GET_NEXT_LINE and Single_Space must run before Split, so that runs of blanks do not
         ' produce empty words.
-        work_ln_new_save = SYN_Get_word.GET_NEXT_LINE(spec, True, True)
-        work_ln_new = Trim(work_ln_new_save)
+        work_ln_new = Trim(SYN_Get_word.GET_NEXT_LINE(spec, True, True))
         work_ln_new = SYN_Convert.Single_Space(work_ln_new)
         Dim w() As String = Split(work_ln_new, " ")
         ' Compares every pair of words, including the function name, so an input sharing the
@@ -52,9 +51,9 @@ Module BEQ_TT
             ' Slots from 4 up take the input names in reverse symbol-table order.
             ' BUILD_TRUTH_TABLE_FROM_TT fills slot 3+n from column n, so both must keep this
             ' mapping. Slot 39 is always the output.
-            bq_Source(4 + se_ctr).Name_ = bq_SYMBOL_ARRAY(bq_SYMBOL_CTR - se_ctr)
+            bq_Source(xstimFirst + se_ctr).Name_ = bq_SYMBOL_ARRAY(bq_SYMBOL_CTR - se_ctr)
         Next
-        bq_Source(39).Name_ = bq_FUNCTION_NAME
+        bq_Source(OUT_sig).Name_ = bq_FUNCTION_NAME
     End Sub
     ''' <summary>
     ''' Anything other than 0 or 1 becomes Lx, including characters that are not valid.
@@ -130,18 +129,18 @@ Module BEQ_TT
             String_in = Replace(String_in, "-", "x")
             ' The waveform vectors start at index 1 and are ended by -1. The -1 is overwritten by
             ' the next row, and Vector_length always equals the number of rows stored.
-            If spec.SYN_SPEC And bq_SYMBOL_CTR + 1 <= 10 Then
+            If spec.SYN_SPEC And bq_SYMBOL_CTR + 1 <= Number_of_Xstims_max Then
                 'build array source (2)
                 For bit_ctr = 1 To Len(String_in) - 1
-                    bq_Source(3 + bit_ctr).Vector(STATE_ctr_Actual) = Char_To_Level(spec, Mid(String_in, bit_ctr, 1))
+                    bq_Source(xstimFirstMinus1 + bit_ctr).Vector(STATE_ctr_Actual) = Char_To_Level(spec, Mid(String_in, bit_ctr, 1))
                 Next
-                bq_Source(39).Vector(STATE_ctr_Actual) = Char_To_Level(spec, Mid(String_in, Len(String_in), 1))
+                bq_Source(OUT_sig).Vector(STATE_ctr_Actual) = Char_To_Level(spec, Mid(String_in, Len(String_in), 1))
                 For bit_ctr = 1 To Len(String_in) - 1
-                    bq_Source(3 + bit_ctr).Vector(STATE_ctr_Actual + 1) = -1
-                    bq_Source(3 + bit_ctr).Vector_length = STATE_ctr_Actual
+                    bq_Source(xstimFirstMinus1 + bit_ctr).Vector(STATE_ctr_Actual + 1) = -1
+                    bq_Source(xstimFirstMinus1 + bit_ctr).Vector_length = STATE_ctr_Actual
                 Next
-                bq_Source(39).Vector(STATE_ctr_Actual + 1) = -1
-                bq_Source(39).Vector_length = STATE_ctr_Actual
+                bq_Source(OUT_sig).Vector(STATE_ctr_Actual + 1) = -1
+                bq_Source(OUT_sig).Vector_length = STATE_ctr_Actual
             End If
             STATE_ctr_Expected = 0
             ' Builds a mask of the input columns given as 0 or 1. The first column gets position
@@ -193,19 +192,19 @@ Module BEQ_TT
         For TRUTH_TABLE_ptr = 0 To bq_TRUTH_TABLE_END
             If bq_TRUTH_TABLE(TRUTH_TABLE_ptr) = -2 Then
                 bq_TRUTH_TABLE(TRUTH_TABLE_ptr) = L0
-                If spec.SYN_SPEC And bq_SYMBOL_CTR + 1 <= 10 Then
+                If spec.SYN_SPEC And bq_SYMBOL_CTR + 1 <= Number_of_Xstims_max Then
                     String_in = SYN_Convert.Decimal_to_Binary(TRUTH_TABLE_ptr, True, bq_SYMBOL_CTR + 1) + "0"
-                    truth_vector_length = bq_Source(39).Vector_length + 1
+                    truth_vector_length = bq_Source(OUT_sig).Vector_length + 1
                     For bit_ctr = 1 To Len(String_in) - 1
-                        bq_Source(3 + bit_ctr).Vector(truth_vector_length) = Char_To_Level(spec, Mid(String_in, bit_ctr, 1))
+                        bq_Source(xstimFirstMinus1 + bit_ctr).Vector(truth_vector_length) = Char_To_Level(spec, Mid(String_in, bit_ctr, 1))
                     Next
-                    bq_Source(39).Vector(truth_vector_length) = Char_To_Level(spec, Mid(String_in, Len(String_in), 1))
+                    bq_Source(OUT_sig).Vector(truth_vector_length) = Char_To_Level(spec, Mid(String_in, Len(String_in), 1))
                     For bit_ctr = 1 To Len(String_in) - 1
-                        bq_Source(3 + bit_ctr).Vector(truth_vector_length + 1) = -1
-                        bq_Source(3 + bit_ctr).Vector_length = truth_vector_length
+                        bq_Source(xstimFirstMinus1 + bit_ctr).Vector(truth_vector_length + 1) = -1
+                        bq_Source(xstimFirstMinus1 + bit_ctr).Vector_length = truth_vector_length
                     Next
-                    bq_Source(39).Vector(truth_vector_length + 1) = -1
-                    bq_Source(39).Vector_length = truth_vector_length
+                    bq_Source(OUT_sig).Vector(truth_vector_length + 1) = -1
+                    bq_Source(OUT_sig).Vector_length = truth_vector_length
                 End If
             End If
         Next

@@ -5,7 +5,7 @@ Module SYN_Ckt_init
         For part_ctr = 1 To Part_count_totl
             ' Parts with primitive 6 or 9, or part 52, count as inverting even when Inverts is
             ' False.
-            If Parts_list(part_ctr).Inverts Or Parts_list(part_ctr).Primitive = 6 Or Parts_list(part_ctr).Primitive = 9 Or Parts_list(part_ctr).Part = 52 Then
+            If Parts_list(part_ctr).Inverts Or Parts_list(part_ctr).Primitive = 6 Or Parts_list(part_ctr).Primitive = 9 Or Parts_list(part_ctr).Part = Part_type.calnelio_cp Then
                 inverting_part_found = True
             End If
         Next

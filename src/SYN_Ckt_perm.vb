@@ -69,7 +69,7 @@ Module SYN_Ckt_perm
         Dim select_1_avbl, select_0_avbl As Boolean
         ' Result 3 is never stored as a solution. The store holds at most 10 circuits, and
         ' reaching 10 ends the search.
-        If spec.app = SYN_e_h.apptool.SYN And Circuit_works And (Not (Current_Syn_Result = 3)) Then
+        If spec.app = SYN_e_h.apptool.SYN And Circuit_works And (Not (Current_Syn_Result = SYN_e_h.syn_result_enum.WAV_err)) Then
             Circuit_solutions_count = Circuit_solutions_count + 1
             For part_ctr = 1 To Part_count_totl
                 Solution_part_list_Q(Circuit_solutions_count, part_ctr) = Parts_list(part_ctr)
@@ -80,7 +80,7 @@ Module SYN_Ckt_perm
             select_1_avbl = False : select_0_avbl = False
             Calculate_circuit_netlist(select_1_avbl, select_0_avbl)
             netlist_Circuit_works(Circuit_solutions_count) = netlist_string
-            If Circuit_solutions_count = 10 Then Solution_Q_is_Full = True : Fall_thru_and_Terminate = True
+            If Circuit_solutions_count = Number_of_solutions_max Then Solution_Q_is_Full = True : Fall_thru_and_Terminate = True
         End If
         ' Applies to any app, so the search stops after the first working circuit.
         If Circuit_works And Solution_FIRST_SW Then Fall_thru_and_Terminate = True
@@ -111,7 +111,7 @@ Module SYN_Ckt_perm
 
 
         ' The permutation check runs only when filter 0 is on and Parts_mode is 2.
-        If Not Filter_Enable(0) OrElse Parts_mode <> 2 OrElse Parts_list_permutation_OK() Then
+        If Not Filter_Enable(comperm) OrElse Parts_mode <> aparts OrElse Parts_list_permutation_OK() Then
 
 
             PRINT_PRE_SIMULATION_INFO_1(spec)

@@ -59,7 +59,7 @@ Module SYN_Ckt_plot
         '------------------------------------------
         Dim k As Integer
         '-----------------------------
-        For k = 4 To SYN_Globals_h.xstimLast
+        For k = SYN_Globals_h.xstimFirst To SYN_Globals_h.xstimLast
             Netlist_name(k) = SYN_Globals_h.Source(k).Name_
         Next k
         'calc u numbers
@@ -198,7 +198,7 @@ Module SYN_Ckt_plot
     End Function
     Private Sub Place_Part(ByRef spec As SpecRecord_h.SpecRecord, ByRef Print_Map_ptr() As String, ByRef src_num As Integer, ByRef field_num As Integer, ByRef first_line_min As Integer)
         '-----------------
-        Dim arg_spill_flag As Integer = 1
+        Dim part_top_line As Integer = 1
         Dim k, i As Integer
         Dim sav_last_line_used As Integer = 0
         k = src_num - xstimLast
@@ -207,14 +207,14 @@ Module SYN_Ckt_plot
         If k > 0 Then
             If Map_load_order_of_Parts_list(k) = 0 Then 'LOAD part on map
                 Map_field(field_num).Next_Line = Maximize(Map_field(field_num).Next_Line, first_line_min)
-                arg_spill_flag = Map_field(field_num).Next_Line
+                part_top_line = Map_field(field_num).Next_Line
                 sav_last_line_used = Load_Map_with_Part(spec, Print_Map_ptr, field_num, first_line_min, k)
                 For i = 1 To SYN_Globals_h.Parts_list(k).Input_count
                     Boolean_Trace_Back_Part_in_Progress(SYN_Globals_h.Xstim_count + k) = True
                     ' Each input of this part is placed one field to the left. Its starting line
                     ' is taken from this part's Next_Line and what Load_Map_with_Part returned,
                     ' offset by the input's position i.
-                    Place_Part(spec, Print_Map_ptr, perm_num_cp(SYN_Globals_h.Source(src_num).First_input_col - 1 + i), field_num - 1, arg_spill_flag + sav_last_line_used + i - 2)
+                    Place_Part(spec, Print_Map_ptr, perm_num_cp(SYN_Globals_h.Source(src_num).First_input_col - 1 + i), field_num - 1, part_top_line + sav_last_line_used + i - 2)
                     Boolean_Trace_Back_Part_in_Progress(SYN_Globals_h.Xstim_count + k) = False
                 Next i
             End If
@@ -248,7 +248,7 @@ Module SYN_Ckt_plot
         inx = inx + Len(In_string)
     End Sub
     Private Sub Plot_Print_Map(ByRef Print_Map_ptr() As String)
-        Dim Xall_field_filled_flag As Boolean = False
+        Dim any_field_filled As Boolean = False
         Dim line_num, field_num As Integer
         ' The buffer is wide enough for a full map line plus a 4-space gap for each of the 27
         ' fields: 1125 + 108 + 1 = 1234.
@@ -256,16 +256,16 @@ Module SYN_Ckt_plot
         For line_num = 1 To Print_map_lines - 1
             If Print_map_Line_is_active(line_num) Then
                 inx = 1
-                Xall_field_filled_flag = False
+                any_field_filled = False
                 For field_num = 1 To 27
                     ' Fields whose width is zero are left out of the printed line. Filled fields
                     ' after the first are separated by four spaces, except the output field 27.
                     If Map_field(field_num).Last_col - Map_field(field_num).First_col > 0 Then
-                        If Xall_field_filled_flag And Not (field_num = 27) Then
+                        If any_field_filled And Not (field_num = 27) Then
                             fill_map_buffer("    ")
                         End If
                         fill_map_buffer(Mid(Print_Map_ptr(line_num), Map_field(field_num).First_col, Map_field(field_num).Last_col - Map_field(field_num).First_col + 1))
-                        Xall_field_filled_flag = True
+                        any_field_filled = True
                     End If
                 Next field_num
                 ' inx ends one past the last character written, so inx - 1 characters are printed,

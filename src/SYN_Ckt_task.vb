@@ -80,16 +80,16 @@ Module SYN_Ckt_task
       End If
       If Next_number <> 0 Then
 
-        ' Every GoTo CONNECTION_IS_LEGAL drops this candidate and moves to the next j. Mode 2
+        ' Every GoTo CONNECTION_IS_ILLEGAL drops this candidate and moves to the next j. Mode 2
         ' keeps inputs in rising sort order once a number above 3 is placed.
-        If Input_pin(Next_column).Permute_mode = 2 Then
+        If Input_pin(Next_column).Permute_mode = permute_ Then
 
           If Curr_number > 3 Then
             If Next_number_sort <= Perm_number_sort(Curr_column) Then
-              GoTo CONNECTION_IS_LEGAL
+              GoTo CONNECTION_IS_ILLEGAL
             End If
           End If
-        ElseIf Input_pin(Next_column).Permute_mode = 4 _
+        ElseIf Input_pin(Next_column).Permute_mode = multipermute_ _
                 AndAlso Next_number > 3 Then
           ' Mode 4 drops a candidate above 3 whose sort number already sits on an earlier input of
           ' the same part.
@@ -100,22 +100,22 @@ Module SYN_Ckt_task
               Exit For
             End If
           Next i
-          If PIN_CONNECTIONS_LEGAL Then GoTo CONNECTION_IS_LEGAL
+          If PIN_CONNECTIONS_LEGAL Then GoTo CONNECTION_IS_ILLEGAL
         End If
 
         If Input_pin(Next_column).Duplicate_part <> 0 Then
           If Duplicate_part() = True Then
-            GoTo CONNECTION_IS_LEGAL
+            GoTo CONNECTION_IS_ILLEGAL
           End If
         End If
 
         ' Part 50 is calnelio, Pin_name 1 is d_pin and Primitive 3 is inv_gate; once the flop output's
         ' complement is known, an inverter may drive the d pin only if it is that complement.
-        If Input_pin(Next_column).Pin_name = 1 And Input_pin(Next_column).Part = 50 Then
-          If Source(Next_number).Primitive = 3 Then
+        If Input_pin(Next_column).Pin_name = Pin_name_type.d_pin And Input_pin(Next_column).Part = Part_type.calnelio Then
+          If Source(Next_number).Primitive = Logic_Primitive_type.inv_gate Then
             If NOT_Function(Input_pin(Next_column).Output_number) <> 0 Then
               If Next_number <> NOT_Function(Input_pin(Next_column).Output_number) Then
-                GoTo CONNECTION_IS_LEGAL
+                GoTo CONNECTION_IS_ILLEGAL
               End If
             End If
           End If
@@ -123,9 +123,9 @@ Module SYN_Ckt_task
 
 
         'Test for cases where the Next_number being fed, will NOT be used for no_xstim filter
-        If Filter_Enable(4) Then
+        If Filter_Enable(ckt_using_all_inputs) Then
           If Xstim_or_Part_will_not_be_used Then
-            GoTo CONNECTION_IS_LEGAL
+            GoTo CONNECTION_IS_ILLEGAL
           End If
         End If
 
@@ -133,7 +133,7 @@ Module SYN_Ckt_task
         If Next_number = 2 Then
           If Input_pin(Next_column).Logic_class = Logic_class_type.edge_trig_ff Then
             If Illegal_Clock_inactive_State() Then
-              GoTo CONNECTION_IS_LEGAL
+              GoTo CONNECTION_IS_ILLEGAL
             End If
           End If
         End If
@@ -147,12 +147,12 @@ Module SYN_Ckt_task
         If Input_pin(Next_column).Primitive = Logic_Primitive_type.or_gate Then
           If Source(Next_number).Part = Part_type.calnelio _
               And Input_pin(Next_column).Output_number = Perm_number(Source(Next_number).First_input_col) Then
-            GoTo CONNECTION_IS_LEGAL
+            GoTo CONNECTION_IS_ILLEGAL
           End If
         ElseIf Input_pin(Next_column).Primitive = Logic_Primitive_type.and_gate AndAlso _
                  ((Source(Next_number).Part = Part_type.calnelio Or Source(Next_number).Part = Part_type.calnelio_c) And _
                    Input_pin(Next_column).Output_number = Perm_number(Source(Next_number).First_input_col)) Then
-          GoTo CONNECTION_IS_LEGAL
+          GoTo CONNECTION_IS_ILLEGAL
         End If
 
         If And_Or_ALL_ckt Then
@@ -167,7 +167,7 @@ Module SYN_Ckt_task
                           OrElse (Source(Curr_number).Primitive = Logic_Primitive_type.and_gate AndAlso _
                           Perm_number_sort(Source(Curr_number).Last_input_col) >= _
                               first_active_Perm_number_sort(Source(Next_number).First_input_col)) Then
-                GoTo CONNECTION_IS_LEGAL
+                GoTo CONNECTION_IS_ILLEGAL
               End If
             End If
 
@@ -190,7 +190,7 @@ Module SYN_Ckt_task
               End If
             Next
             If FILTER_PASS = False Then
-              GoTo CONNECTION_IS_LEGAL
+              GoTo CONNECTION_IS_ILLEGAL
             End If
           End If
 
@@ -204,14 +204,14 @@ Module SYN_Ckt_task
                           OrElse (Source(Curr_number).Primitive = Logic_Primitive_type.or_gate AndAlso _
                           Perm_number_sort(Source(Curr_number).Last_input_col) >= _
                               first_active_Perm_number_sort(Source(Next_number).First_input_col)) Then
-                GoTo CONNECTION_IS_LEGAL
+                GoTo CONNECTION_IS_ILLEGAL
               End If
             End If
           End If
 
           ' Do not allow adjacent RED (SINGLETONS) signals - change mode acts as an OR gate.
           If And_Or_Singleton Then
-            If And_Or_Redundancy() Then GoTo CONNECTION_IS_LEGAL
+            If And_Or_Redundancy() Then GoTo CONNECTION_IS_ILLEGAL
           End If
         End If
 
@@ -220,7 +220,7 @@ Module SYN_Ckt_task
           If Input_pin(Next_column).Primitive = Logic_Primitive_type.or_gate AndAlso Source(Next_number).Primitive = Logic_Primitive_type.and_gate Then
             If Input_pin(Next_column).Position > 1 Then
               If And_Or_Redundancy2(Next_number) Then
-                GoTo CONNECTION_IS_LEGAL
+                GoTo CONNECTION_IS_ILLEGAL
               End If
             End If
           End If
@@ -232,7 +232,7 @@ Module SYN_Ckt_task
           If Filter_Enable_Out_synch_1 Then
             perm_num_once_removed = Perm_number(Source(Next_number).First_input_col + 1)
             If Source(perm_num_once_removed).Signal_type <> Signal_type_type.clk Then
-              GoTo CONNECTION_IS_LEGAL
+              GoTo CONNECTION_IS_ILLEGAL
             End If
           End If
 
@@ -241,7 +241,7 @@ Module SYN_Ckt_task
           If OUT_Synchronous_SW AndAlso calnelio_ic_min > 2 AndAlso _
              (Perm_number(Source(Next_number).First_input_col + 2) <> 2 OrElse _
                  (calnelio_ic_min = 4 AndAlso Perm_number(Source(Next_number).Last_input_col) <> 2)) Then
-            GoTo CONNECTION_IS_LEGAL
+            GoTo CONNECTION_IS_ILLEGAL
           End If
 
           If Filter_Enable_Out_synch_2 Then
@@ -249,7 +249,7 @@ Module SYN_Ckt_task
               perm_num_once_removed = Perm_number(Source(Next_number).First_input_col + 1)
               If perm_num_once_removed <= xstimLast Then
                 If Xstim_qualifies_as_calnelio_Output_clk(perm_num_once_removed) = False Then
-                  GoTo CONNECTION_IS_LEGAL
+                  GoTo CONNECTION_IS_ILLEGAL
                 End If
               End If
             End If
@@ -270,7 +270,7 @@ Module SYN_Ckt_task
           End If
         End If
       End If
-CONNECTION_IS_LEGAL:
+CONNECTION_IS_ILLEGAL:
     Next j
     ' Tag_cnt still 1 means this call was the number's only user, so the count taken at entry is
     ' given back.

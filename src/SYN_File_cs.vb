@@ -12,8 +12,8 @@ Module SYN_File_cs
         ' Two tics count as the same input slice unless some non-clk IN_SIGNAL is 0 at one and 1
         ' at the other. An x, r, f or any other level matches anything, and clk-type signals are
         ' ignored.
-        For xstim = 4 To xstim_last
-            If src(xstim).Signal_type = 1 Then Continue For
+        For xstim = xstimFirst To xstim_last
+            If src(xstim).Signal_type = Signal_type_type.clk Then Continue For
             If src(xstim).Vector(tic) = L0 And src(xstim).Vector(tic_scan) = L1 Or _
             src(xstim).Vector(tic) = L1 And src(xstim).Vector(tic_scan) = L0 Then
                 Return False
@@ -39,9 +39,9 @@ ByVal xstim_last As Integer) As Boolean
         Combinational_per_OUT_vector_wkg = True
 
         ' The last tic has no later partner to compare.
-        For tic = 1 To src(39).Vector_length - 1
+        For tic = 1 To src(OUT_sig).Vector_length - 1
             If Out_vector_wkg(tic) = L0 Or Out_vector_wkg(tic) = L1 Then
-                For tic_scan_start = tic + 1 To src(39).Vector_length
+                For tic_scan_start = tic + 1 To src(OUT_sig).Vector_length
                     If (Out_vector_wkg(tic) = L0 And Out_vector_wkg(tic_scan_start) = L1 Or _
                     Out_vector_wkg(tic) = L1 And Out_vector_wkg(tic_scan_start) = L0) AndAlso _
                     Xstim_slices_Equivalent(spec, src, tic, tic_scan_start, xstim_last) Then
@@ -82,7 +82,7 @@ ByVal xstim_last As Integer) As Boolean
 
         ' Each search resumes at the previous stop tic, which is the next edge's starting 0/1
         ' point.
-        While Valid_OUT_sig_rf_Edge_found(src, edge_search_start, src(39).Vector_length, edge_scan_start, edge_scan_stop, edge_rfRF_state)
+        While Valid_OUT_sig_rf_Edge_found(src, edge_search_start, src(OUT_sig).Vector_length, edge_scan_start, edge_scan_stop, edge_rfRF_state)
             '     // next search
             edge_search_start = edge_scan_stop
 
@@ -198,7 +198,7 @@ ByVal xstim_last As Integer) As Boolean
         edge_search_start = 1
 
         While True
-            If Valid_OUT_sig_rf_Edge_found(src, edge_search_start, src(39).Vector_length, edge_scan_start, edge_scan_stop, edge_rfRF_state) Then
+            If Valid_OUT_sig_rf_Edge_found(src, edge_search_start, src(OUT_sig).Vector_length, edge_scan_start, edge_scan_stop, edge_rfRF_state) Then
                 '     // next search
                 edge_search_start = edge_scan_stop
 
@@ -271,7 +271,7 @@ ByVal xstim_last As Integer) As Boolean
 
         ' Copies indexes 0 to 1025, so src(39).Vector needs at least 1026 elements.
         For tic = 0 To UBound(Out_vector_wkg)
-            Out_vector_wkg(tic) = src(39).Vector(tic)
+            Out_vector_wkg(tic) = src(OUT_sig).Vector(tic)
 
         Next tic
 

@@ -16,16 +16,16 @@ Module SYN_File_fn
 
         Hold_string = ""
 
-        For xstim_inx = 4 To xstimLast
+        For xstim_inx = xstimFirst To xstimLast
             Hold_string = Hold_string & Source(xstim_inx).Name_ & " "
 
         Next xstim_inx
 
-        Hold_string = Hold_string & Source(39).Name_ & vbNewLine
+        Hold_string = Hold_string & Source(OUT_sig).Name_ & vbNewLine
 
         For Vector_inx = 1 To Out_vector_length
 
-            For xstim_inx = 4 To xstimLast
+            For xstim_inx = xstimFirst To xstimLast
 
                 str = LCase(Level_to_String(Source(xstim_inx).Vector(Vector_inx)))
                 If str = "1" Or str = "0" Or str = "x" Then
@@ -37,7 +37,7 @@ Module SYN_File_fn
                 End If
 
             Next xstim_inx
-            str = LCase(Level_to_String(Source(39).Vector(Vector_inx)))
+            str = LCase(Level_to_String(Source(OUT_sig).Vector(Vector_inx)))
 
             If str = "1" Or str = "0" Or str = "x" Then
 
@@ -78,7 +78,7 @@ Module SYN_File_fn
 
         While True
 
-            If Valid_signal_Edge_found(src, 39, Current_search_start, scan_stop, _
+            If Valid_signal_Edge_found(src, OUT_sig, Current_search_start, scan_stop, _
             edge_scan_start, edge_scan_stop, edge_rfRF_state, False) Then
 
                 ' Plain 0/1 transitions without an r or f mark come back as Lx and are skipped.
@@ -145,7 +145,7 @@ Optional ByVal L_H As Boolean = False) As Boolean
                   'scan for 1st valid point in the vector
                If src(signal).Vector(tic_scan) = L0 Or _
                src(signal).Vector(tic_scan) = L1 And Not _
-               (src(signal).Signal_type = 1 Or L_H) Then
+               (src(signal).Signal_type = Signal_type_type.clk Or L_H) Then
 
                         edge_start_level = src(signal).Vector(tic_scan)
                         flip_edge_found = True
@@ -156,7 +156,7 @@ Optional ByVal L_H As Boolean = False) As Boolean
                ' For the OUT_SIGNAL, tics that are not 0 or 1 are passed over. A repeat of the
                ' start level moves the start forward until an r or f is seen. After that, a repeat
                ' closes the edge as L_R after r or L_F after f.
-               If signal = 39 Then
+               If signal = OUT_sig Then
                   '/* OUT_SIGNAL: the edge carries the rf field found on the way */
                   If src(signal).Vector(tic_scan) = edge_start_level And edge_rfRF_state = Lx Then
                      edge_scan_start = tic_scan
@@ -202,7 +202,7 @@ Optional ByRef header As String = "")
 
 
         ' The count must drop while the record is still in this slot.
-        If Source(xstim_inx).Signal_type = 1 Then
+        If Source(xstim_inx).Signal_type = Signal_type_type.clk Then
 
             IN_SIGNAL_clk_type_count = IN_SIGNAL_clk_type_count - 1 '$$$cp
 
@@ -219,47 +219,47 @@ Optional ByRef header As String = "")
 
         Xstim_count = Xstim_count - 1
         ' IN_SIGNALs occupy slots 4 to 3 + Xstim_count, so with 3 signals left xstimLast is 6.
-        xstimLast = 4 + Xstim_count - 1 '$$$cp 3.3.11 xstim_count replaced xstIMLast
+        xstimLast = xstimFirst + Xstim_count - 1 '$$$cp 3.3.11 xstim_count replaced xstIMLast
 
     End Sub 'Delete_Xstim
 
 
     Public Sub Delete_Clk_Signals(Optional ByRef header As String = "")
-        Dim valid_flag As Boolean
+        Dim deleted As Boolean
 
 
         Do
-            valid_flag = False
+            deleted = False
 
             ' A For bound is read once on entry, and after a deletion both it and the indexes are
             ' stale, so the scan restarts from slot 4.
-            For i As Integer = 4 To xstimLast
+            For i As Integer = xstimFirst To xstimLast
 
-                If Source(i).Signal_type = 1 Then
+                If Source(i).Signal_type = Signal_type_type.clk Then
 
                     Delete_Xstim(i, header)
-                    valid_flag = True
+                    deleted = True
                     Exit For
 
                 End If
 
             Next
-        Loop Until valid_flag = False
+        Loop Until deleted = False
 
     End Sub
 
     Public Sub Delete_Sequential_parts()
-        Dim valid_flag As Boolean
+        Dim deleted As Boolean
         Dim part_count_totl As Integer = Initial_part_name_count_totl
 
         Do
-            valid_flag = False
+            deleted = False
 
             For i As Integer = 1 To part_count_totl
 
                 ' Removes class 3 parts and clears both of their primitive flags. The scan
                 ' restarts after each removal because the list shifts.
-                If Parts_list_Initial(i).Logic_class = 3 Then
+                If Parts_list_Initial(i).Logic_class = Sequential_logic_class Then
 
                     Parts_list_Initial_Primitive_flag(Parts_list_Initial(i).Primitive, 0) = 0
                     Parts_list_Initial_Primitive_flag(Parts_list_Initial(i).Primitive, _
@@ -276,7 +276,7 @@ Optional ByRef header As String = "")
                     Initial_part_name_count_totl = Initial_part_name_count_totl - 1
                     part_count_totl = Initial_part_name_count_totl
 
-                    valid_flag = True
+                    deleted = True
                     Exit For
 
                 End If
@@ -284,7 +284,7 @@ Optional ByRef header As String = "")
 
             Next
 
-        Loop Until valid_flag = False
+        Loop Until deleted = False
 
     End Sub
 
@@ -300,7 +300,7 @@ Optional ByRef header As String = "")
         lx_edge_scan_start = 1   'start of edge search
         lx_edge_scan_stop = 0
         lx_edge_rfRF_state = Lx
-        If Source(inx).Signal_type = 1 Then 'For next clk edge
+        If Source(inx).Signal_type = Signal_type_type.clk Then 'For next clk edge
 
             Return Valid_signal_Edge_found(Source, inx, 1, Out_vector_length, lx_edge_scan_start, lx_edge_scan_stop, lx_edge_rfRF_state, False)
 
@@ -326,16 +326,16 @@ Optional ByRef header As String = "")
     End Function 'needed_signal
 
     Public Sub Delete_Useless_Xstims()
-        Dim valid_flag As Boolean
+        Dim deleted As Boolean
 
         Do
-            valid_flag = False
+            deleted = False
 
             ' Follows the same restart rule as Delete_Clk_Signals.
-            For i As Integer = 4 To xstimLast
+            For i As Integer = xstimFirst To xstimLast
                 If Not needed_signal(i) Then
 
-                    If Source(i).Signal_type = 1 Then
+                    If Source(i).Signal_type = Signal_type_type.clk Then
 
                         Delete_Xstim(i, " no L-H edges - :clk")
 
@@ -345,11 +345,11 @@ Optional ByRef header As String = "")
                         Delete_Xstim(i, " no L-H or H-L edges -")
                     End If
 
-                    valid_flag = True
+                    deleted = True
                     Exit For
                 End If
             Next
 
-        Loop Until valid_flag = False
+        Loop Until deleted = False
     End Sub
 End Module 'SYN_File_fn

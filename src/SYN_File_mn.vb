@@ -17,7 +17,7 @@ Module SYN_File_mn
 
         ' Input signals are stored from Source(4) upward. OL_inx = 1 means no signal has been
         ' staged in Source(39) yet.
-        IL_inx = 4
+        IL_inx = xstimFirst
         OL_inx = 1
         print_signals_initialized = False
 
@@ -33,11 +33,9 @@ Module SYN_File_mn
         '* called by - Open_files_and_load_data
         '***************************************************************************
 
-        Dim Max_ON_length As Integer
         Dim Xoption_code, jj, nn As Integer
 
-        Max_ON_length = 0
-        For Xoption_code = Max_ON_length To UBound(SYN_Doc_mn.Option_Name)
+        For Xoption_code = 0 To UBound(SYN_Doc_mn.Option_Name)
             ' jj becomes the length of the option name's leading part, before its first
             ' lowercase letter, space or "*". Only that part must match, case-insensitively: a
             ' name "ABCdef" gives jj = 3, so any word starting with "abc" selects it. The
@@ -53,10 +51,10 @@ Module SYN_File_mn
                 ' Options 4 to 7 are exclusive: all four are cleared before the matched one is
                 ' set below.
                 If Mid(SYN_Doc_mn.Option_Name(Xoption_code), 1, 8) = "SOLUTION" Then
-                    SYN_Doc_mn.Option_ON(4) = False
-                    SYN_Doc_mn.Option_ON(5) = False
-                    SYN_Doc_mn.Option_ON(6) = False
-                    SYN_Doc_mn.Option_ON(7) = False
+                    SYN_Doc_mn.Option_ON(SOLUTION_F) = False
+                    SYN_Doc_mn.Option_ON(SOLUTION_S) = False
+                    SYN_Doc_mn.Option_ON(SOLUTION_E) = False
+                    SYN_Doc_mn.Option_ON(SOLUTION_A) = False
                 ElseIf Mid(SYN_Doc_mn.Option_Name(Xoption_code), 1, 8) = "WAVEFORM" Then
                     ' In these cases the waveform option is dropped, and options 8 to 11 keep
                     ' their values.
@@ -64,19 +62,19 @@ Module SYN_File_mn
                         Exit Sub
                     Else
                         ' Options 8 to 11 are exclusive in the same way as 4 to 7.
-                        SYN_Doc_mn.Option_ON(8) = False
-                        SYN_Doc_mn.Option_ON(9) = False
-                        SYN_Doc_mn.Option_ON(10) = False
-                        SYN_Doc_mn.Option_ON(11) = False
+                        SYN_Doc_mn.Option_ON(WAVEFORM_0) = False
+                        SYN_Doc_mn.Option_ON(WAVEFORM_1) = False
+                        SYN_Doc_mn.Option_ON(WAVEFORM_2) = False
+                        SYN_Doc_mn.Option_ON(WAVEFORM_3) = False
                     End If
                 End If
                 ' And binds tighter than Or, so this reads: SYN with a WAV_err result, or no
                 ' NETLIST, or option code 1, 2, 8 to 11 or 16. A recognized option that fails
                 ' this test, or the two tests below, is dropped without an error, because Exit
                 ' Sub follows either way.
-                If spec.app = apptool.SYN And Current_Syn_Result = SYN_e_h.syn_result_enum.WAV_err Or Not NETLIST_specified Or Xoption_code = 1 Or Xoption_code = 2 Or Xoption_code = 8 Or Xoption_code = 9 Or Xoption_code = 10 Or Xoption_code = 11 Or Xoption_code = 16 Then
-                    If spec.HW_Mode = False And (Xoption_code = 1 Or Xoption_code = 2 Or Xoption_code = 16) Then
-                    ElseIf Xoption_code = 20 And SSolver_Varient <> "LDT" Then
+                If spec.app = apptool.SYN And Current_Syn_Result = SYN_e_h.syn_result_enum.WAV_err Or Not NETLIST_specified Or Xoption_code = NO_GLIT Or Xoption_code = NO_OUTPUT_GLIT Or Xoption_code = WAVEFORM_0 Or Xoption_code = WAVEFORM_1 Or Xoption_code = WAVEFORM_2 Or Xoption_code = WAVEFORM_3 Or Xoption_code = NO_FF_INI Then
+                    If spec.HW_Mode = False And (Xoption_code = NO_GLIT Or Xoption_code = NO_OUTPUT_GLIT Or Xoption_code = NO_FF_INI) Then
+                    ElseIf Xoption_code = LDT And SSolver_Varient <> "LDT" Then
                     Else
                         SYN_Doc_mn.Option_ON(Xoption_code) = True
                     End If
@@ -100,35 +98,35 @@ Module SYN_File_mn
         Dim Xi As Integer
 
         ' Options 1 and 2 forbid glitches, so their switches are the inverse.
-        Glitches_allowed_SW = Not Option_ON(1)
-        OUT_Glitch_allowed_SW = Not Option_ON(2)
-        Solution_FIRST_SW = Option_ON(4)
-        Solution_SIMPLE_SW = Option_ON(5)
-        Solution_EQUIV_SW = Option_ON(6)
-        Solution_ALL_SW = Option_ON(7)
+        Glitches_allowed_SW = Not Option_ON(NO_GLIT)
+        OUT_Glitch_allowed_SW = Not Option_ON(NO_OUTPUT_GLIT)
+        Solution_FIRST_SW = Option_ON(SOLUTION_F)
+        Solution_SIMPLE_SW = Option_ON(SOLUTION_S)
+        Solution_EQUIV_SW = Option_ON(SOLUTION_E)
+        Solution_ALL_SW = Option_ON(SOLUTION_A)
         ' The highest-numbered option wins. With none of 8 to 11 on, Waveform_print_mode keeps
         ' its value.
-        If Option_ON(11) Then
+        If Option_ON(WAVEFORM_3) Then
             spec.Waveform_print_mode = 3
-        ElseIf Option_ON(10) Then
+        ElseIf Option_ON(WAVEFORM_2) Then
             spec.Waveform_print_mode = 2
-        ElseIf Option_ON(9) Then
+        ElseIf Option_ON(WAVEFORM_1) Then
             spec.Waveform_print_mode = 1
-        ElseIf Option_ON(8) Then
+        ElseIf Option_ON(WAVEFORM_0) Then
             spec.Waveform_print_mode = 0
         End If
 
         If Sequential_Circuit Or NETLIST_specified Then
-            FF_Initialize_SW = Not Option_ON(16)
+            FF_Initialize_SW = Not Option_ON(NO_FF_INI)
         End If
         If Sequential_Circuit Then
             ' * check clock synchronizer usage
-            FF_sync_SW(2) = Option_ON(12)
-            FF_sync_SW(3) = Option_ON(13)
-            FF_sync_SW(4) = Option_ON(14)
+            FF_sync_SW(2) = Option_ON(FF_2IN_SYNC)
+            FF_sync_SW(3) = Option_ON(FF_3IN_SYNC)
+            FF_sync_SW(4) = Option_ON(FF_4IN_SYNC)
             ' FF_sync_SW(2) to (4) pair with DFFS, DFFAS and DFFSR, as tested in
             ' Analyze_In_Out_Waveforms. Option 15 turns on all three.
-            If Option_ON(15) Then
+            If Option_ON(FF_ALL_SYNC) Then
                 FF_sync_SW(2) = True
                 FF_sync_SW(3) = True
                 FF_sync_SW(4) = True
@@ -139,25 +137,25 @@ Module SYN_File_mn
             FF_sync_SW(0) = True
             ' * if unused, FF_sync_SW(0) flag and remove from syn_seq
             For Xi = 2 To 4
-                If Parts_list_Initial_Primitive_flag(10, Xi) <> 0 And Not FF_sync_SW(Xi) Then
+                If Parts_list_Initial_Primitive_flag(calnelio, Xi) <> 0 And Not FF_sync_SW(Xi) Then
                     FF_sync_SW(0) = False
                 End If
             Next
 
-            OUT_Dedicated_SW = Option_ON(18)
-            OUT_Synchronous_SW = Option_ON(19)
-            Gate_Latches_allowed_SW = Option_ON(17)
+            OUT_Dedicated_SW = Option_ON(OUT_DED)
+            OUT_Synchronous_SW = Option_ON(OUT_SYNC)
+            Gate_Latches_allowed_SW = Option_ON(GATE_LATCH)
             ' Without calnelio parts (row 10, column 0 below 1), gate latches are always allowed,
             ' whatever option 17 says.
-            If Parts_list_Initial_Primitive_flag(10, 0) < 1 Then
+            If Parts_list_Initial_Primitive_flag(calnelio, 0) < 1 Then
                 Gate_Latches_allowed_SW = True
             End If
 
         Else
             ' A combinational circuit clears the sequential options 12 to 19. Option 16 is
             ' kept when a NETLIST is given, since it still sets FF_Initialize_SW.
-            For Xi = 12 To 19
-                If NETLIST_specified And Xi = 16 Then
+            For Xi = FF_2IN_SYNC To OUT_SYNC
+                If NETLIST_specified And Xi = NO_FF_INI Then
                 Else
                     Option_ON(Xi) = False
                 End If
@@ -187,7 +185,7 @@ Module SYN_File_mn
         If OL_inx > 1 Then
             ' Same staging rule as Load_Input_Output_data: the previous column is committed
             ' from Source(39) only when the next one starts.
-            CopySrcRecord(Source(39), Source(IL_inx))
+            CopySrcRecord(Source(OUT_sig), Source(IL_inx))
 
             Source(IL_inx).Primitive = 0
             If Source(IL_inx).Signal_type = SYN_e_h.sig_type_enum.CLOCK Then
@@ -196,20 +194,20 @@ Module SYN_File_mn
 
             Xstim_count = Xstim_count + 1
 
-            xstimLast = 4 + Xstim_count - 1
+            xstimLast = xstimFirst + Xstim_count - 1
 
-            If Xstim_count > 10 Then
-                temp_str = "number of input signals is > " & 10
+            If Xstim_count > Number_of_Xstims_max Then
+                temp_str = "number of input signals is > " & Number_of_Xstims_max
                 SYN_Put_fn.put_error_and_quit(temp_str)
             End If
             IL_inx = IL_inx + 1
         End If
 
-        If Len(Espr_Name_inputs(data_slice_number)) > 32 Then
-            temp_str = "signal " & Espr_Name_inputs(data_slice_number) & " is longer than " & 32 & " characters"
+        If Len(Espr_Name_inputs(data_slice_number)) > Signal_Name_Length_max Then
+            temp_str = "signal " & Espr_Name_inputs(data_slice_number) & " is longer than " & Signal_Name_Length_max & " characters"
             SYN_Put_fn.put_error_and_quit(temp_str)
         Else
-            Source(39).Name_ = Espr_Name_inputs(data_slice_number)
+            Source(OUT_sig).Name_ = Espr_Name_inputs(data_slice_number)
         End If
 
         If IsNumeric(Espr_Name_inputs(data_slice_number)) Then
@@ -217,23 +215,23 @@ Module SYN_File_mn
             SYN_Put_fn.put_error_and_quit(temp_str)
         End If
 
-        For IL_inx_stop = 4 To xstimLast
-            If UCase(Source(IL_inx_stop).Name_) = UCase(Source(39).Name_) Then
+        For IL_inx_stop = xstimFirst To xstimLast
+            If UCase(Source(IL_inx_stop).Name_) = UCase(Source(OUT_sig).Name_) Then
                 temp_str = "IN_OUT_SIGNALS name """ & RTrim(Source(IL_inx_stop).Name_) & """ is repeated"
                 SYN_Put_fn.put_error_and_quit(temp_str)
                 Exit For
             End If
         Next
-        tix = InStr(Source(39).Name_, ":")
+        tix = InStr(Source(OUT_sig).Name_, ":")
         If tix Then
             ' A ":type" suffix is cut from the name and must match one of the three
             ' Signal_type_image entries. Without a suffix the type is 0.
-            sig_type_str = Mid(Source(39).Name_, tix + 1)
-            Source(39).Name_ = Left(Source(39).Name_, tix - 1)
+            sig_type_str = Mid(Source(OUT_sig).Name_, tix + 1)
+            Source(OUT_sig).Name_ = Left(Source(OUT_sig).Name_, tix - 1)
             IS_type_found = False
             For jx = 0 To 2
                 If UCase(SYN_e_h.Signal_type_image(jx)) = UCase(sig_type_str) Then
-                    Source(39).Signal_type = jx
+                    Source(OUT_sig).Signal_type = jx
                     IS_type_found = True
                     Exit For
                 End If
@@ -242,7 +240,7 @@ Module SYN_File_mn
                 SYN_Put_fn.put_error_at_line_and_quit(spec, "undefined signal-type "":" & sig_type_str & """")
             End If
         Else
-            Source(39).Signal_type = 0
+            Source(OUT_sig).Signal_type = 0
         End If
         '*************************
         '*  load in slice data
@@ -259,11 +257,11 @@ Module SYN_File_mn
             ' This test must stay ahead of the InStr mapping below. InStr returns 1 for an
             ' empty search string, so an empty slice would otherwise be taken as "0".
             If slice = "" Then
-                Source(39).Vector(ar_1) = -1
+                Source(OUT_sig).Vector(ar_1) = -1
                 Exit Do
             End If
             If ar_1 > 1025 Then
-                SYN_Put_fn.put_error_at_line(spec, "signal """ & RTrim(Source(39).Name_) & """ waveform length is > " & 1024)
+                SYN_Put_fn.put_error_at_line(spec, "signal """ & RTrim(Source(OUT_sig).Name_) & """ waveform length is > " & Number_of_IO_clock_tics_max)
                 Exit Do
             End If
 
@@ -279,11 +277,11 @@ Module SYN_File_mn
 
             If InStr("01x", slice) >= 1 Then
                 If slice = "0" Then
-                    Source(39).Vector(ar_1) = L0
+                    Source(OUT_sig).Vector(ar_1) = L0
                 ElseIf slice = "1" Then
-                    Source(39).Vector(ar_1) = L1
+                    Source(OUT_sig).Vector(ar_1) = L1
                 ElseIf slice = "x" Then
-                    Source(39).Vector(ar_1) = Lx
+                    Source(OUT_sig).Vector(ar_1) = Lx
                 End If
                 ar_1 = ar_1 + 1
             End If
@@ -294,7 +292,7 @@ Module SYN_File_mn
 
             ElseIf slice = "x" Then
                 '** go through and generate an :clk signal error mssg
-                If Source(39).Signal_type = SYN_e_h.sig_type_enum.CLOCK And Not reset_out_ztemp_if_ON Then
+                If Source(OUT_sig).Signal_type = SYN_e_h.sig_type_enum.CLOCK And Not reset_out_ztemp_if_ON Then
                     SYN_Put_fn.put_error_at_line(spec, ":clk signal """ & slice & """ states are not allowed - error")
                     reset_out_ztemp_if_ON = True
                 End If
@@ -306,7 +304,7 @@ Module SYN_File_mn
         Loop
 
         IO_VECTOR_LOOP = False
-        Source(39).Vector_length = ar_1 - 1
+        Source(OUT_sig).Vector_length = ar_1 - 1
         Out_vector_length = ar_1 - 1
 
         OL_inx = OL_inx + 1
@@ -353,7 +351,7 @@ Module SYN_File_mn
             ' previous call sits in the staging slot Source(39) and is copied into
             ' Source(IL_inx) here. The last signal read therefore stays in Source(39) and is
             ' not counted in Xstim_count.
-            CopySrcRecord(Source(39), Source(IL_inx))
+            CopySrcRecord(Source(OUT_sig), Source(IL_inx))
 
             Source(IL_inx).Primitive = 0
             If Source(IL_inx).Signal_type = SYN_e_h.sig_type_enum.CLOCK Then
@@ -363,21 +361,21 @@ Module SYN_File_mn
             Xstim_count = Xstim_count + 1
             ' Committed signals occupy Source(4) to Source(xstimLast). With Xstim_count = 3
             ' they fill slots 4 to 6, and xstimLast is 6.
-            xstimLast = 4 + Xstim_count - 1
+            xstimLast = xstimFirst + Xstim_count - 1
             ' The check follows the increment, so the eleventh committed signal stops the
             ' load.
-            If Xstim_count > 10 Then
-                temp_str = "number of input signals is > " & 10
+            If Xstim_count > Number_of_Xstims_max Then
+                temp_str = "number of input signals is > " & Number_of_Xstims_max
                 SYN_Put_fn.put_error_and_quit(temp_str)
             End If
             IL_inx = IL_inx + 1
         End If
 
-        If Len(spec.next_word) > 32 Then
-            temp_str = "signal " & spec.next_word & " is longer than " & 32 & " characters"
+        If Len(spec.next_word) > Signal_Name_Length_max Then
+            temp_str = "signal " & spec.next_word & " is longer than " & Signal_Name_Length_max & " characters"
             SYN_Put_fn.put_error_at_line_and_quit(spec, temp_str)
         Else
-            Source(39).Name_ = RTrim(spec.next_word)
+            Source(OUT_sig).Name_ = RTrim(spec.next_word)
         End If
 
         If IsNumeric(spec.next_word) Then
@@ -385,8 +383,8 @@ Module SYN_File_mn
             SYN_Put_fn.put_error_at_line_and_quit(spec, temp_str)
         End If
 
-        For IL_inx_stop = 4 To xstimLast
-            If UCase(Source(IL_inx_stop).Name_) = UCase(Source(39).Name_) Then
+        For IL_inx_stop = xstimFirst To xstimLast
+            If UCase(Source(IL_inx_stop).Name_) = UCase(Source(OUT_sig).Name_) Then
                 temp_str = "IN_OUT_SIGNALS name """ & RTrim(Source(IL_inx_stop).Name_) & """ is repeated"
                 ' Unlike the Espresso reader, a repeated name is reported here but loading
                 ' continues.
@@ -403,7 +401,7 @@ Module SYN_File_mn
             IS_type_found = False
             For IS_type = 0 To 2
                 If UCase(SYN_e_h.Signal_type_image(IS_type)) = UCase(TMP_ALPHA) Then
-                    Source(39).Signal_type = IS_type
+                    Source(OUT_sig).Signal_type = IS_type
                     IS_type_found = True
                     Exit For
                 End If
@@ -415,7 +413,7 @@ Module SYN_File_mn
         Else
             ' Push the character back so the waveform loop reads it as the first state.
             SYN_Get_word.BACKUP_CHAR(spec, 1, True)
-            Source(39).Signal_type = 0
+            Source(OUT_sig).Signal_type = 0
         End If
 
 
@@ -433,11 +431,11 @@ Module SYN_File_mn
             CHA = SYN_Get_word.GET_NEXT_CHAR(spec, True, False, True, False)
             ' Chr(3) marks the end of input, which is reached here only when the closing ";"
             ' is missing.
-            If CHA = Chr(3) Then
-                SYN_Put_fn.put_error_at_line_and_quit(spec, "signal """ & RTrim(Source(39).Name_) & """ must end with "";""")
+            If CHA = SYN_Get_word.chETX Then
+                SYN_Put_fn.put_error_at_line_and_quit(spec, "signal """ & RTrim(Source(OUT_sig).Name_) & """ must end with "";""")
             End If
             If ar_1 > 1025 Then
-                SYN_Put_fn.put_error_at_line_and_quit(spec, "signal """ & RTrim(Source(39).Name_) & """ waveform length is > " & 1024)
+                SYN_Put_fn.put_error_at_line_and_quit(spec, "signal """ & RTrim(Source(OUT_sig).Name_) & """ waveform length is > " & Number_of_IO_clock_tics_max)
                 Do
                     If CHA = ";" Then
                         Vector_end_detected = True
@@ -484,25 +482,25 @@ Module SYN_File_mn
             If InStr("01rfxhluo", CHA) >= 1 Then
                 str_temp = str_temp + CHA
                 If CHA = "0" Then
-                    Source(39).Vector(ar_1) = L0
+                    Source(OUT_sig).Vector(ar_1) = L0
                 ElseIf CHA = "1" Then
-                    Source(39).Vector(ar_1) = L1
+                    Source(OUT_sig).Vector(ar_1) = L1
                 ElseIf CHA = "r" Then
-                    Source(39).Vector(ar_1) = Lr
+                    Source(OUT_sig).Vector(ar_1) = Lr
                 ElseIf CHA = "f" Then
-                    Source(39).Vector(ar_1) = Lf
+                    Source(OUT_sig).Vector(ar_1) = Lf
                 ElseIf CHA = "x" Then
-                    Source(39).Vector(ar_1) = Lx
+                    Source(OUT_sig).Vector(ar_1) = Lx
                 ElseIf spec.Input_Signals Then
                     Select Case CHA
                         Case "h"
-                            Source(39).Vector(ar_1) = Sh
+                            Source(OUT_sig).Vector(ar_1) = Sh
                         Case "l"
-                            Source(39).Vector(ar_1) = Sl
+                            Source(OUT_sig).Vector(ar_1) = Sl
                         Case "u"
-                            Source(39).Vector(ar_1) = Su
+                            Source(OUT_sig).Vector(ar_1) = Su
                         Case "o"
-                            Source(39).Vector(ar_1) = Osc
+                            Source(OUT_sig).Vector(ar_1) = Osc
                     End Select
                 End If
                 ar_1 = ar_1 + 1
@@ -514,7 +512,7 @@ Module SYN_File_mn
 
             ElseIf CHA = "r" Or CHA = "f" Or CHA = "x" Then
                 '** go through and generate an :clk signal error mssg
-                If Source(39).Signal_type = SYN_e_h.sig_type_enum.CLOCK And Not reset_out_ztemp_if_ON Then
+                If Source(OUT_sig).Signal_type = SYN_e_h.sig_type_enum.CLOCK And Not reset_out_ztemp_if_ON Then
                     SYN_Put_fn.put_error_at_line(spec, ":clk signal """ & CHA & """ states are not allowed - error")
                     reset_out_ztemp_if_ON = True
                 End If
@@ -524,7 +522,7 @@ Module SYN_File_mn
             ElseIf CHA = ";" Then
                 ' -1 marks the end of the waveform one slot past the last state. For "0011;",
                 ' states go to slots 1 to 4, -1 goes to slot 5, and Vector_length is 4.
-                Source(39).Vector(ar_1) = -1
+                Source(OUT_sig).Vector(ar_1) = -1
                 Exit Do
             Else
                 SYN_Put_fn.put_error_at_line(spec, "illegal IN_OUT_SIGNAL character """ & CHA & """")
@@ -535,11 +533,11 @@ Module SYN_File_mn
 
         IO_VECTOR_LOOP = False
 
-        If Source(39).Vector(ar_1 - 1) = Lr Or Source(39).Vector(ar_1 - 1) = Lf Then
+        If Source(OUT_sig).Vector(ar_1 - 1) = Lr Or Source(OUT_sig).Vector(ar_1 - 1) = Lf Then
             SYN_Put_fn.put_error_at_line(spec, "SIGNAL cannot end with ""r"" or ""f""")
         End If
 
-        Source(39).Vector_length = ar_1 - 1
+        Source(OUT_sig).Vector_length = ar_1 - 1
 
         ' Out_vector_length always takes the length of the signal just read, so after loading
         ' it holds the last signal's length.
@@ -555,7 +553,7 @@ Module SYN_File_mn
         ' into slot Netlist_number_inx. Reading 5, 7, 9 leaves slot 1 = 5, slot 2 = 7, slot 0
         ' = 9 and Netlist_number_inx = 3.
         Netlist_number(Netlist_number_inx, Netlist_Section_count) = Netlist_number(0, Netlist_Section_count)
-        Netlist_number_inx = Smaller_of(Netlist_number_inx + 1, 251)
+        Netlist_number_inx = Smaller_of(Netlist_number_inx + 1, Number_of_sinks_max)
         Netlist_number_inx_Array(Netlist_Section_count) = Netlist_number_inx
         Netlist_number(0, Netlist_Section_count) = Number 'put the Number the last signal belongs to
 
@@ -580,7 +578,7 @@ Module SYN_File_mn
         '*****************************************************************************
 
         Dim str_temp, number_str, CHA As String
-        Dim Number, Xn As Integer
+        Dim Xn As Integer
 
         number_str = ""
 
@@ -591,14 +589,11 @@ Module SYN_File_mn
 
             If str_temp >= "A" And str_temp <= "Z" Then
                 If str_temp = "L" Then
-                    Number = 1
-                    load_netlist_array(Number)
+                    load_netlist_array(Logic_0)
                 ElseIf str_temp = "H" Then
-                    Number = 2
-                    load_netlist_array(Number)
+                    load_netlist_array(Logic_1)
                 ElseIf str_temp = "X" Then
-                    Number = 3
-                    load_netlist_array(Number)
+                    load_netlist_array(Logic_x)
                 Else
                     ' Any other letter ends the section and is pushed back, so the caller
                     ' reads it as the next word.
@@ -629,11 +624,9 @@ Module SYN_File_mn
                 ' Numbers above 0 are shifted by 3 so they cannot collide with L, H and X (1,
                 ' 2 and 3). "12" is stored as 15, and 0 stays 0.
                 If CInt(number_str) > 0 Then
-                    Number = CInt(number_str) + 3
-                    load_netlist_array(Number)
+                    load_netlist_array(CInt(number_str) + xstimFirstMinus1)
                 Else
-                    Number = CInt(number_str)
-                    load_netlist_array(Number)
+                    load_netlist_array(CInt(number_str))
                 End If
             End If
         Loop
@@ -668,7 +661,7 @@ Module SYN_File_mn
             ElseIf UpperCase_next_alpha = Section_Name(SYN_e_h.Section_name_enum.Comment) Then
                 rerun_ALPHA = False
                 Exit Sub
-            ElseIf UpperCase_next_alpha = Chr(3) Then
+            ElseIf UpperCase_next_alpha = SYN_Get_word.chETX Then
                 Exit Sub
             Else
                 ' Espresso ".i" and ".o" words are recognized only in the LDT variant, and
@@ -733,7 +726,7 @@ File_Load_ERROR_PREVIEW:
 
             ElseIf UpperCase_next_alpha = Section_Name(SYN_e_h.Section_name_enum.Comment) Then
                 Exit Sub
-            ElseIf UpperCase_next_alpha = Chr(3) Then
+            ElseIf UpperCase_next_alpha = SYN_Get_word.chETX Then
                 Exit Sub
             ElseIf UpperCase_next_alpha = Section_Name(SYN_e_h.Section_name_enum.IN_OUT_SIGNALS) Then
                 Load_mode = "IN_OUT"
@@ -768,13 +761,13 @@ File_Load_ERROR_PREVIEW:
                 ' In Input_Signals mode the print mode follows the options as they are read,
                 ' with the same priority as Set_Option_SWitches.
                 If spec.Input_Signals Then
-                    If Option_ON(11) Then
+                    If Option_ON(WAVEFORM_3) Then
                         spec.Waveform_print_mode = 3
-                    ElseIf Option_ON(10) Then
+                    ElseIf Option_ON(WAVEFORM_2) Then
                         spec.Waveform_print_mode = 2
-                    ElseIf Option_ON(9) Then
+                    ElseIf Option_ON(WAVEFORM_1) Then
                         spec.Waveform_print_mode = 1
-                    ElseIf Option_ON(8) Then
+                    ElseIf Option_ON(WAVEFORM_0) Then
                         spec.Waveform_print_mode = 0
                     End If
                 End If
@@ -903,7 +896,7 @@ File_Load_ERROR:
                 SYN_File_fn.Delete_Sequential_parts()
             End If
 
-            If Combinational_Circuit And Xstim_count <= 10 And (Not NETLIST_specified Or Filter_netlisted_ckts_SW) Then
+            If Combinational_Circuit And Xstim_count <= Number_of_Xstims_max And (Not NETLIST_specified Or Filter_netlisted_ckts_SW) Then
 
                 ' Minimization runs on a separate record with all printing flags off. Only the
                 ' three gate-input counts are copied back.
@@ -931,7 +924,7 @@ File_Load_ERROR:
                 SYN_File_pts.Add_Parts_to_Parts_list_Initial(spec)
             End If
 
-            If Not NETLIST_specified And Parts_list_Initial_Primitive_flag(10, 0) < 1 Then
+            If Not NETLIST_specified And Parts_list_Initial_Primitive_flag(calnelio, 0) < 1 Then
                 SYN_File_fn.Delete_Clk_Signals(" * There are no calnelio parts - :clk")
             End If
 
@@ -973,11 +966,11 @@ File_Load_ERROR:
         If OUT_Synchronous_SW Then
             ' The first flip-flop type present sets calnelio_ic_min, checked in the order DFFS,
             ' DFFAS, DFFSR.
-            If Parts_list_Initial_Primitive_flag(10, SYN_e_h.optional_ff_enum.DFFS) = 1 Then
+            If Parts_list_Initial_Primitive_flag(calnelio, SYN_e_h.optional_ff_enum.DFFS) = 1 Then
                 calnelio_ic_min = 2
-            ElseIf Parts_list_Initial_Primitive_flag(10, SYN_e_h.optional_ff_enum.DFFAS) = 1 Then
+            ElseIf Parts_list_Initial_Primitive_flag(calnelio, SYN_e_h.optional_ff_enum.DFFAS) = 1 Then
                 calnelio_ic_min = 3
-            ElseIf Parts_list_Initial_Primitive_flag(10, SYN_e_h.optional_ff_enum.DFFSR) = 1 Then
+            ElseIf Parts_list_Initial_Primitive_flag(calnelio, SYN_e_h.optional_ff_enum.DFFSR) = 1 Then
                 calnelio_ic_min = 4
             Else
                 SYN_Put_fn.put_error("At least (1) flip-flop is needed for an OUT_SYNCHRONOUS circuit")
@@ -998,7 +991,7 @@ File_Load_ERROR:
         End If
 
         ' Once set, Option_ON(0) is never cleared here.
-        Option_ON(0) = Option_ON(0) Or (Combinational_Circuit And SYN_File_pts.Force_No_And_Or_order(spec))
+        Option_ON(NO_AND_OR_O) = Option_ON(NO_AND_OR_O) Or (Combinational_Circuit And SYN_File_pts.Force_No_And_Or_order(spec))
 
         '*************************************
         '* set clock edge
@@ -1022,7 +1015,7 @@ File_Load_ERROR:
             If Sequential_Circuit Then
                 SYN_Ff_init.Check_FF_Initialize_Conditions(spec)
 
-                If FF_sync_SW(2) And Parts_list_Initial_Primitive_flag(10, SYN_e_h.optional_ff_enum.DFFS) = 1 Or FF_sync_SW(3) And Parts_list_Initial_Primitive_flag(10, SYN_e_h.optional_ff_enum.DFFAS) = 1 Or FF_sync_SW(4) And Parts_list_Initial_Primitive_flag(10, SYN_e_h.optional_ff_enum.DFFSR) = 1 Or OUT_Synchronous_SW Then
+                If FF_sync_SW(2) And Parts_list_Initial_Primitive_flag(calnelio, SYN_e_h.optional_ff_enum.DFFS) = 1 Or FF_sync_SW(3) And Parts_list_Initial_Primitive_flag(calnelio, SYN_e_h.optional_ff_enum.DFFAS) = 1 Or FF_sync_SW(4) And Parts_list_Initial_Primitive_flag(calnelio, SYN_e_h.optional_ff_enum.DFFSR) = 1 Or OUT_Synchronous_SW Then
                     If IN_SIGNAL_clk_type_count = 0 Then
                         SYN_Put_fn.put_error("At least (1) IN_SIGNAL "":clk"" is needed for a FF/OUT_SYNCHRONOUS circuit")
                     End If

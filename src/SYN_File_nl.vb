@@ -45,16 +45,16 @@ Module SYN_File_nl
                     Parts_list_Initial(i_prt_Init).Input_count) + _
                     Parts_list_Initial(i_prt_Init).Part_count_hi
             If Not flip_flop_group_started Then
-                If Parts_list_Initial(i_prt_Init).Logic_class = 3 Then
+                If Parts_list_Initial(i_prt_Init).Logic_class = Sequential_logic_class Then
                     flip_flop_group_started = True
                 End If
             Else
-                If Parts_list_Initial(i_prt_Init).Logic_class <> 3 Then
+                If Parts_list_Initial(i_prt_Init).Logic_class <> Sequential_logic_class Then
                     A_flip_flop_group_ended = True
                 End If
             End If
             ' Any flip-flop entry after the group has ended prints the netlist and stops the run.
-            If A_flip_flop_group_ended And (Parts_list_Initial(i_prt_Init).Logic_class = 3) Then
+            If A_flip_flop_group_ended And (Parts_list_Initial(i_prt_Init).Logic_class = Sequential_logic_class) Then
                 SYN_Put_fn.Print_NLst_Initial_Parts_and_Netlist(spec)
                 SYN_Put_fn.put_error_and_quit("PARTS error - flip-flop parts must be listed consecutively (without gaps)")
             End If
@@ -93,7 +93,7 @@ Module SYN_File_nl
                 If Netlist_number(netlist_iinx, Netlist_Section_count) > 0 Then
                     ' Positive values are shown 3 lower, the same shift applied to the upper bound
                     ' printed below; zero and negative values are shown as stored.
-                    netlist_val = Netlist_number(netlist_iinx, Netlist_Section_count) - 3
+                    netlist_val = Netlist_number(netlist_iinx, Netlist_Section_count) - xstimFirstMinus1
                 Else
                     netlist_val = Netlist_number(netlist_iinx, Netlist_Section_count)
                 End If
@@ -102,7 +102,7 @@ Module SYN_File_nl
                     put_error("NETLIST error - Netlist number should be L H X")
                 Else
                     put_error("NETLIST error - number """ & netlist_val & _
-                              """ should be L H X or between 1.." & (SYN_Globals_h.xstimLast + Part_count_totl - 3))
+                              """ should be L H X or between 1.." & (SYN_Globals_h.xstimLast + Part_count_totl - xstimFirstMinus1))
                 End If
             End If
         Next

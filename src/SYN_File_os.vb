@@ -27,13 +27,11 @@ Module SYN_File_os
                 ' filled; an edge at tic 3 with the next start at 7 fills tics 4 to 6.
                 start_rng = tic + 1
                 end_rng = next_edge_start_tic - 1
-                is_Assign_ab_Fill(Source(39).Vector, start_rng, end_rng, L_R)
+                is_Assign_ab_Fill(Source(OUT_sig).Vector, start_rng, end_rng, L_R)
             ElseIf Last_edge = L_F Then
-                ' The names are swapped here, but the fill still receives the ascending range tic
-                ' + 1 to next_edge_start_tic - 1, the same as for a rising edge.
-                end_rng = tic + 1
-                start_rng = next_edge_start_tic - 1
-                is_Assign_ab_Fill(Source(39).Vector, end_rng, start_rng, L_F)
+                start_rng = tic + 1
+                end_rng = next_edge_start_tic - 1
+                is_Assign_ab_Fill(Source(OUT_sig).Vector, start_rng, end_rng, L_F)
             End If
         End While
         '
@@ -88,7 +86,7 @@ Module SYN_File_os
         '
         '* Check if :OUT_SIGNAL was specified
         '
-        If Mid(Source(39).Name_, 1, 1) = " " Then
+        If Mid(Source(OUT_sig).Name_, 1, 1) = " " Then
             ' A blank first character of the name is taken to mean no output signal was given.
             put_error_and_quit("at least one IN_OUT_SIGNAL (the output) is required")
         End If
@@ -96,7 +94,7 @@ Module SYN_File_os
         '* Detect an OUT_SIGNAL edge to 0 or 1 to see if the output vector is not all 0 or 1
         '
         search_start_tic = 1
-        While SYN_File_fn.Valid_signal_Edge_found(Source, 39, search_start_tic, Out_vector_length, _
+        While SYN_File_fn.Valid_signal_Edge_found(Source, OUT_sig, search_start_tic, Out_vector_length, _
                                                   tic, next_edge_start_tic, Last_Edge_type, False)
             ' The count adds to its existing value and is not reset here; any single edge marks
             ' the output as having both levels.
@@ -125,11 +123,11 @@ Module SYN_File_os
         '
         '* Check if the vector length of all input signals is the same as the output waveform
         '
-        For i1 = 4 To xstimLast
+        For i1 = xstimFirst To xstimLast
             ' Every length error is collected before QUIT_if_Errors stops the run.
             If Source(i1).Vector_length <> Out_vector_length Then
                 put_error("waveform lengths of input signal """ & RTrim(Source(i1).Name_) & _
-                          """ and output signal """ & RTrim(Source(39).Name_) & _
+                          """ and output signal """ & RTrim(Source(OUT_sig).Name_) & _
                           """ are not equal")
             End If
         Next
@@ -139,7 +137,7 @@ Module SYN_File_os
         '* The exception is the case of the optional flip_flop_clk which should always exist in pairs
         '* When an CMD_FF_SYNC style edge-sync occurs, we will internally assign positive edges for clk=1
         '
-        For i1 = 4 To xstimLast - 1
+        For i1 = xstimFirst To xstimLast - 1
             For i2 = i1 + 1 To xstimLast
                 Matched_waveforms_flag = True
                 ' Compares the whole array of the first signal, index 0 included; the first
@@ -160,8 +158,8 @@ Module SYN_File_os
                 '
                 '* Check for flip_flop_clks. Do they conflict in type with another system
                 '
-                If Source(i1).Signal_type = 1 And _
-                   Source(i2).Signal_type = 1 Then
+                If Source(i1).Signal_type = Signal_type_type.clk And _
+                   Source(i2).Signal_type = Signal_type_type.clk Then
                     '
                     '* Check for conflicting system clocks of :clk type
                     '* Look for empty slices with edges that correspond apart from NOT & floating pins
@@ -209,7 +207,7 @@ Module SYN_File_os
         Dim Outp_edge_end_tic As Integer = 0
         Dim Edge_type As Integer = Lx
         '
-        While SYN_File_fn.Valid_signal_Edge_found(Source, 39, new_start_tic, Out_vector_length, Source_tic, _
+        While SYN_File_fn.Valid_signal_Edge_found(Source, OUT_sig, new_start_tic, Out_vector_length, Source_tic, _
                                                   next_start_tic, Last_edge_type, False)
             ' The outer scan position is saved here because the per-input searches below overwrite
             ' next_start_tic and Source_tic through their ByRef arguments.
@@ -222,7 +220,7 @@ Module SYN_File_os
             '**  Validate that possible mating Xstim edges match Output edge slices  **
             '**************************************************************************
             '
-            For inx = 4 To xstimLast
+            For inx = xstimFirst To xstimLast
                 '
                 '================================================================================================
                 '
@@ -278,11 +276,11 @@ Module SYN_File_os
         '* Find any input signal state change    *
         '*****************************************
         '
-        For xinx = 4 To xstimLast
+        For xinx = xstimFirst To xstimLast
             ' Only inputs that change between tic and tic + 1 are considered, so tic must be below
             ' the vector length.
             If Source(xinx).Vector(tic) <> Source(xinx).Vector(tic + 1) Then
-                If Source(xinx).Signal_type = 1 Then
+                If Source(xinx).Signal_type = Signal_type_type.clk Then
                     ' A :clk-type input counts only on a 0 to 1 edge; its falling edge never
                     ' causes an output change.
                     If Source(xinx).Vector(tic) = L0 And _
@@ -300,8 +298,8 @@ Module SYN_File_os
                         End If
                         ' A changing input that is X at the same tic as an X output also counts as
                         ' a cause.
-                        If (Source(39).Vector(tic) = Lx And Source(xinx).Vector(tic) = Lx) _
-                        Or (Source(39).Vector(tic + 1) = Lx And Source(xinx).Vector(tic + 1) = Lx) Then
+                        If (Source(OUT_sig).Vector(tic) = Lx And Source(xinx).Vector(tic) = Lx) _
+                        Or (Source(OUT_sig).Vector(tic + 1) = Lx And Source(xinx).Vector(tic + 1) = Lx) Then
                             One_or_more_Input_Signal_State_changes_found = True
                             Exit Function
                         End If
@@ -326,7 +324,7 @@ Module SYN_File_os
         For otic = 1 To Out_vector_length - 1
             ' Each tic is paired with tic + 1, so the loop ends one short of the vector length.
             ' Errors are only collected here; no quit follows in this routine.
-            If (Source(39).Vector(otic) <> Source(39).Vector(otic + 1)) Then
+            If (Source(OUT_sig).Vector(otic) <> Source(OUT_sig).Vector(otic + 1)) Then
                 ' In OUT_SYNCHRONOUS mode every output change needs a rising edge on a :clk-type
                 ' input.
                 If OUT_Synchronous_SW Then
@@ -358,8 +356,8 @@ Module SYN_File_os
         '
         Opposite_Output_State_01_or_10 = False
         '
-        If (Source(39).Vector(tic) = L0 And Source(39).Vector(tic_scan) = L1) Or _
-           (Source(39).Vector(tic) = L1 And Source(39).Vector(tic_scan) = L0) Then
+        If (Source(OUT_sig).Vector(tic) = L0 And Source(OUT_sig).Vector(tic_scan) = L1) Or _
+           (Source(OUT_sig).Vector(tic) = L1 And Source(OUT_sig).Vector(tic_scan) = L0) Then
             ' An X at either tic gives False.
             Opposite_Output_State_01_or_10 = True
         End If
@@ -383,14 +381,14 @@ Module SYN_File_os
         '* Find S sources with 1 pos_Edge corresponding to all output state changes
         '******************************************************
         '
-        For i = 4 To xstimLast
+        For i = xstimFirst To xstimLast
             ' Both counters add to their existing values and are not reset here. Type 2 inputs are
             ' left out of the general count.
             If Xstim_qualifies_as_calnelio_Output_clk(i) Then
-                If Not (Source(i).Signal_type = 2) Then
+                If Not (Source(i).Signal_type = Signal_type_type.Data) Then
                     Xstims_OK_as_OUT_pin_calnelio_clk += 1
                 End If
-                If (Source(i).Signal_type = 1) Then
+                If (Source(i).Signal_type = Signal_type_type.clk) Then
                     Xstims_clk_OK_as_OUT_pin_calnelio_clk += 1
                     ' Keeps the last qualifying :clk input, which is used only when exactly one
                     ' qualified.
@@ -411,7 +409,7 @@ Module SYN_File_os
                 '
                 '* The only possible clk goes to xstim class 4
                 '
-                Classify_Xstim(Xstim_clk_inx, 4)
+                Classify_Xstim(Xstim_clk_inx, Xstim_class_type.needed_out_sync_clk)
                 '
             End If
         End If
@@ -437,11 +435,11 @@ Module SYN_File_os
         '
         One_bit_difference_in_Xstim_slices = False
         '
-        For xinx = 4 To xstimLast
+        For xinx = xstimFirst To xstimLast
             ' Counts inputs going 0 to 1 between the two tics, plus 1 to 0 for non-clock types; a
             ' falling :clk-type input is ignored.
             If (Source(xinx).Vector(tic) = L0 And Source(xinx).Vector(tic_scan) = L1) Or _
-               (Not (Source(xinx).Signal_type = 1) And Source(xinx).Vector(tic) = L1 And Source(xinx).Vector(tic_scan) = L0) Then
+               (Not (Source(xinx).Signal_type = Signal_type_type.clk) And Source(xinx).Vector(tic) = L1 And Source(xinx).Vector(tic_scan) = L0) Then
                 ' one_bit_diff_inx keeps the last match and is meaningful only when the function
                 ' returns True. It is module state that the caller reads straight after the call.
                 one_bit_diff_inx = xinx
@@ -489,7 +487,7 @@ Module SYN_File_os
                     ' running unless the output states are opposite.
                     If Opposite_Output_State_01_or_10(xdif, xinx) AndAlso _
                        One_bit_difference_in_Xstim_slices(xdif, xinx) Then
-                        Classify_Xstim(one_bit_diff_inx, 2)
+                        Classify_Xstim(one_bit_diff_inx, Xstim_class_type.needed_wav)
                     End If
                 Next
             Next
@@ -508,7 +506,7 @@ Module SYN_File_os
         '
         Do
             xstim_edge_count = 0
-            If Not SYN_File_fn.Valid_signal_Edge_found(Source, 39, Outp_edge_start_tic_scan, Out_vector_length, _
+            If Not SYN_File_fn.Valid_signal_Edge_found(Source, OUT_sig, Outp_edge_start_tic_scan, Out_vector_length, _
                                                        edge_tic, Curr_search_ref_sym, Last_Edge_type, False) Then
                 Exit Do
             End If
@@ -521,7 +519,7 @@ Module SYN_File_os
             '
             '* find the Xstim edges that mate with the full clk Output edge
             '
-            For inx = 4 To xstimLast
+            For inx = xstimFirst To xstimLast
                 If SYN_File_fn.Valid_signal_Edge_found(Source, inx, Outp_edge_start_tic, Outp_edge_end_tic, _
                                                        edge_tic, Curr_search_ref_sym, Last_Edge_type, False) Then
                     ' A full rise or fall needs a second input edge after the first within the
@@ -545,7 +543,7 @@ Module SYN_File_os
             If xstim_edge_count = 1 Then
                 ' An output edge matched by exactly one input makes that input class 2; with no
                 ' match or several matches, no class is given.
-                Classify_Xstim(xstim_edge_inx, 2)
+                Classify_Xstim(xstim_edge_inx, Xstim_class_type.needed_wav)
             End If
             '
         Loop
@@ -561,9 +559,9 @@ Module SYN_File_os
             ' Applies only with exactly one :clk-type input, under FF sync without gate latches or
             ' under OUT_SYNCHRONOUS. The first type 1 input is raised to class 3, and any higher
             ' class it already has stays.
-            For inx = 4 To xstimLast
-                If Source(inx).Signal_type = 1 Then
-                    Classify_Xstim(inx, 3)
+            For inx = xstimFirst To xstimLast
+                If Source(inx).Signal_type = Signal_type_type.clk Then
+                    Classify_Xstim(inx, Xstim_class_type.needed_clk)
                     Exit For
                 End If
             Next
@@ -578,17 +576,17 @@ Module SYN_File_os
         If Sequential_Circuit Then
             ' When this flag is set, FF_Initialize_SW stops the class 1 marking; otherwise class 1
             ' is marked whenever Xstim_count is 2.
-            If Parts_list_Initial_Primitive_flag(10, 0) = 1 Then
+            If Parts_list_Initial_Primitive_flag(calnelio, 0) = 1 Then
                 If Not FF_Initialize_SW And (Xstim_count = 2) Then
-                    For inx = 4 To xstimLast
+                    For inx = xstimFirst To xstimLast
                         ' Class 1 only fills unclassified inputs, since classes are never lowered.
-                        Classify_Xstim(inx, 1)
+                        Classify_Xstim(inx, Xstim_class_type.needed_for_2)
                     Next
                 End If
             Else
                 If (Xstim_count = 2) Then
-                    For inx = 4 To xstimLast
-                        Classify_Xstim(inx, 1)
+                    For inx = xstimFirst To xstimLast
+                        Classify_Xstim(inx, Xstim_class_type.needed_for_2)
                     Next
                 End If
             End If
@@ -598,7 +596,7 @@ Module SYN_File_os
         '** Count the total number of classified Xstims               **
         '***************************************************************
         '
-        For inx = 4 To xstimLast
+        For inx = xstimFirst To xstimLast
             If Xstim_waveform_classif(inx) > 0 Then
                 ' Adds to the existing total, which is not reset here.
                 Xstims_needed_min_wav += 1
@@ -627,14 +625,14 @@ Module SYN_File_os
             ' Skipped when spec.Input_Signals is set, leaving the order untouched. This is a
             ' bubble sort on class, highest first; the strict comparison keeps equal classes in
             ' their existing order, and xstimLast - 4 passes suffice.
-            For i = 4 To xstimLast - 1
-                For j = 4 To xstimLast - 1
+            For i = xstimFirst To xstimLast - 1
+                For j = xstimFirst To xstimLast - 1
                     If Xstim_waveform_classif(j) < Xstim_waveform_classif(j + 1) Then
-                        Dim tewmp_classif As Integer
+                        Dim temp_classif As Integer
                         Dim tempCALNELIO As Boolean
-                        tewmp_classif = Xstim_waveform_classif(j)
+                        temp_classif = Xstim_waveform_classif(j)
                         Xstim_waveform_classif(j) = Xstim_waveform_classif(j + 1)
-                        Xstim_waveform_classif(j + 1) = tewmp_classif
+                        Xstim_waveform_classif(j + 1) = temp_classif
                         ' Source records and the calnelio clock flag move with the class so the three
                         ' arrays stay aligned by index; any other array indexed by input number is
                         ' not reordered.

@@ -8,7 +8,7 @@ Module SYN_File_pts
         ' True only when primitives 6 to 9 are absent (flag 0 or -1) and the 1-input inverter is
         ' listed. One of and_input and or_input must also be listed while the other is absent and
         ' its spec input count is at least 2.
-        Force_No_And_Or_order = ((Parts_list_Initial_Primitive_flag(7, 0) < 1) And (Parts_list_Initial_Primitive_flag(8, 0) < 1) And (Parts_list_Initial_Primitive_flag(3, 1) = 1) And (Parts_list_Initial_Primitive_flag(6, 0) < 1) And (Parts_list_Initial_Primitive_flag(9, 0) < 1) And (((Parts_list_Initial_Primitive_flag(and_input, 0) < 1) And (Parts_list_Initial_Primitive_flag(or_input, 0) = 1) And (spec.and_input_count >= 2)) Or ((Parts_list_Initial_Primitive_flag(and_input, 0) = 1) And (Parts_list_Initial_Primitive_flag(or_input, 0) < 1) And (spec.or_input_count >= 2))))
+        Force_No_And_Or_order = ((Parts_list_Initial_Primitive_flag(Logic_Primitive_type.nand_gate, 0) < 1) And (Parts_list_Initial_Primitive_flag(Logic_Primitive_type.nor_gate, 0) < 1) And (Parts_list_Initial_Primitive_flag(Logic_Primitive_type.inv_gate, 1) = 1) And (Parts_list_Initial_Primitive_flag(Logic_Primitive_type.xor_gate, 0) < 1) And (Parts_list_Initial_Primitive_flag(Logic_Primitive_type.xnor_gate, 0) < 1) And (((Parts_list_Initial_Primitive_flag(and_input, 0) < 1) And (Parts_list_Initial_Primitive_flag(or_input, 0) = 1) And (spec.and_input_count >= 2)) Or ((Parts_list_Initial_Primitive_flag(and_input, 0) = 1) And (Parts_list_Initial_Primitive_flag(or_input, 0) < 1) And (spec.or_input_count >= 2))))
     End Function
 
     Private Function Part_info_to_Part_type(ByRef name_ As String, ByRef logic_class As Integer, ByRef Input_count As Integer) As Integer
@@ -17,7 +17,7 @@ Module SYN_File_pts
 
         'these section names change to include the input count #
         If (name_ = "buf") Or (name_ = "inv") Or (name_ = "output") _
-        Or (logic_class = 3) Then
+        Or (logic_class = Sequential_logic_class) Then
             search_name = name_
         Else
             ' Other parts are searched with the input count appended. A name with Input_count 3 is
@@ -71,13 +71,9 @@ Module SYN_File_pts
 
     Public Sub Insert_part(ByRef Primitive As Integer, ByRef Input_count As Integer)
 
-        Dim z As Integer
-
-        z = 0
-
         ' A blank op with range 0 to 25 marks a default entry. LOAD_Parts_data treats only a
         ' non-blank op as an explicit count.
-        Call Insert_part_5(Primitive, Input_count, " ", z, 25)
+        Call Insert_part_5(Primitive, Input_count, " ", 0, Number_of_parts_max)
     End Sub
 
     'after all the part are left, insert inverters and additional gates - if needed
@@ -116,13 +112,13 @@ Module SYN_File_pts
         '14Jan2005  OK Let's go for it.}
 
         'now, quit at the point of parts limits of Max signal paths.
-        If inverters > 25 Then
-            inverters = 25
+        If inverters > Number_of_parts_max Then
+            inverters = Number_of_parts_max
         End If
 
         ' The estimate is the smallest of total, the path estimate and 25. Only an upper bound is
         ' applied.
-        Call Insert_part_5(3, 1, "-", 0, inverters)
+        Call Insert_part_5(Logic_Primitive_type.inv_gate, 1, "-", 0, inverters)
     End Sub
 
     Private Function gates_specified() As Boolean
@@ -130,7 +126,7 @@ Module SYN_File_pts
 
         '(and_input, or_input, inv, & buf part flags are computed at insert into parts list section too soon to be here.)
 
-        For k = and_input To 9
+        For k = and_input To Logic_Primitive_type.xnor_gate
             ' A flag of -1, from a part excluded with a zero count, also counts as specified, so
             ' excluding one gate still suppresses all default gates.
             If (Parts_list_Initial_Primitive_flag(k, 0) <> 0) Then
@@ -144,9 +140,6 @@ Module SYN_File_pts
 
     Public Sub Add_Parts_to_Parts_list_Initial(ByRef spec As SpecRecord)
 
-        Dim Primitive As Integer
-        Dim Input_count As Integer
-
         'if parts[x] are not specified then add any additive, essential gates.
 
         'add an essential OR gate to the Parts list
@@ -157,47 +150,35 @@ Module SYN_File_pts
 
             ' With part discovery on, a 2-input gate is used whatever the spec input counts say.
             If (Combinational_Circuit = True) And (Option_ON(Part_Discovery_cl)) Then
-                Primitive = and_input
-                Input_count = 2
-                Call Insert_part(Primitive, Input_count)
+                Call Insert_part(and_input, 2)
 
-            ElseIf (Combinational_Circuit = True) And (Xstim_count <= 10) _
-            And (spec.and_input_count >= 2) And (spec.and_input_count <= 10) Then
-                ' Here Input_count holds the primitive number and Primitive the input count,
-                ' matching Insert_part's (primitive, input count) order.
-                Input_count = and_input
-                Call Insert_part(Input_count, spec.and_input_count)
+            ElseIf (Combinational_Circuit = True) And (Xstim_count <= Number_of_Xstims_max) _
+            And (spec.and_input_count >= 2) And (spec.and_input_count <= Number_of_primitive_inputs_max) Then
+                Call Insert_part(and_input, spec.and_input_count)
 
-            ElseIf (Combinational_Circuit = True) And (Xstim_count <= 10) _
+            ElseIf (Combinational_Circuit = True) And (Xstim_count <= Number_of_Xstims_max) _
             And (spec.and_input_count >= 0) Then
                 'no action
             Else
                 ' Combinational specs with at most 10 stimuli and a count outside 2 to 10 add no
                 ' gate. Sequential specs, more than 10 stimuli or a negative count get a 2-input
                 ' gate.
-                Input_count = and_input
-                Primitive = 2
-                Call Insert_part(Input_count, Primitive)
+                Call Insert_part(and_input, 2)
             End If
 
             If (Combinational_Circuit = True) And (Option_ON(Part_Discovery_cl)) Then
-                Input_count = or_input
-                Primitive = 2
-                Call Insert_part(Input_count, Primitive)
+                Call Insert_part(or_input, 2)
 
-            ElseIf (Combinational_Circuit = True) And (Xstim_count <= 10) _
-            And (spec.or_input_count >= 2) And (spec.or_input_count <= 10) Then
-                Input_count = or_input
-                Call Insert_part(Input_count, spec.or_input_count)
+            ElseIf (Combinational_Circuit = True) And (Xstim_count <= Number_of_Xstims_max) _
+            And (spec.or_input_count >= 2) And (spec.or_input_count <= Number_of_primitive_inputs_max) Then
+                Call Insert_part(or_input, spec.or_input_count)
 
-            ElseIf (Combinational_Circuit = True) And (Xstim_count <= 10) _
+            ElseIf (Combinational_Circuit = True) And (Xstim_count <= Number_of_Xstims_max) _
             And (spec.or_input_count >= 0) Then
                 'no action
             Else
                 ' Same rules as for the and gate above.
-                Input_count = or_input
-                Primitive = 2
-                Call Insert_part(Input_count, Primitive)
+                Call Insert_part(or_input, 2)
             End If
 
             ' A calnelio flag of -1 (excluded) also blocks the default calnelio.
@@ -211,7 +192,7 @@ Module SYN_File_pts
     Public Sub Add_Inverters_to_Parts_list_Initial()
         ' Inverters are filled only when the 1-input inverter flag is 0. A listed (1) or excluded
         ' (-1) inverter is left as is.
-        If (Parts_list_Initial_Primitive_flag(3, 1) = 0) Then
+        If (Parts_list_Initial_Primitive_flag(Logic_Primitive_type.inv_gate, 1) = 0) Then
             Call Fill_In_Inverters()
         End If
     End Sub
@@ -274,8 +255,8 @@ Module SYN_File_pts
 
                 'don't let part_count = 1 be solved as partcount: =0-1
                 If (.Part_count_op = "=") Then
-                    If (.Part_count_hi > 25) Then
-                        put_error_at_line_and_quit(spec, """" & RTrim(Raw_part_name) & "=" & RTrim(cw3) & """ exceeds the limit of " & CStr(25) & " parts")
+                    If (.Part_count_hi > Number_of_parts_max) Then
+                        put_error_at_line_and_quit(spec, """" & RTrim(Raw_part_name) & "=" & RTrim(cw3) & """ exceeds the limit of " & CStr(Number_of_parts_max) & " parts")
                     Else
                         SKIP_LEADING_SPACES_and_TABS(spec, False, True, False)
                         next_char = GET_NEXT_CHAR(spec, True, False, True, False)
@@ -299,8 +280,8 @@ Module SYN_File_pts
                             End If
 
                             ' Both numbers of a range are checked against the limit of 25.
-                            If (.Part_count_hi > 25) Then
-                                put_error_at_line_and_quit(spec, """" & RTrim(Raw_part_name) & " -" & RTrim(cw3) & """ exceeds the limit of " & CStr(25) & " parts")
+                            If (.Part_count_hi > Number_of_parts_max) Then
+                                put_error_at_line_and_quit(spec, """" & RTrim(Raw_part_name) & " -" & RTrim(cw3) & """ exceeds the limit of " & CStr(Number_of_parts_max) & " parts")
                             End If
                         Else
                             'return 1 char and back up 1 char
@@ -367,8 +348,8 @@ Module SYN_File_pts
                 ' A 1-input request uses the non-quitting error call, while more than 10 inputs
                 ' uses the quitting one.
                 put_error_at_line(spec, "number of inputs must be at least 2 for part """ & RTrim(Raw_part_name) & """")
-            ElseIf (Input_count > 10) Then
-                put_error_at_line_and_quit(spec, "number of inputs cannot exceed " & CStr(10) & " for part """ & RTrim(Raw_part_name) & """")
+            ElseIf (Input_count > Number_of_primitive_inputs_max) Then
+                put_error_at_line_and_quit(spec, "number of inputs cannot exceed " & CStr(Number_of_primitive_inputs_max) & " for part """ & RTrim(Raw_part_name) & """")
             End If
         ElseIf (Input_count <> 0) And (Input_count <> Part_buffer.Input_count) Then
             ' Fixed-count parts accept either no number or exactly their table count.
@@ -420,7 +401,7 @@ Module SYN_File_pts
                 Parts_list_Initial_Primitive_flag(Part_buffer.Primitive, 0) = -1
             End If
             Parts_list_Initial_Primitive_flag(Part_buffer.Primitive, Part_buffer.Input_count) = -1
-        ElseIf ((Part_buffer.Primitive = 2) And (Test_SW = False)) Then
+        ElseIf ((Part_buffer.Primitive = Logic_Primitive_type.buf_gate) And (Test_SW = False)) Then
             ' buf is rejected unless Test_SW is set.
             put_error_at_line_and_quit(spec, """buf"" part is not allowed in PARTS section")
         Else

@@ -296,7 +296,7 @@ endErr:
             ' num_chars is one more than the length of word, so the 33rd character raises the
             ' error and a 32-character word is returned with that character pushed back. Preview
             ' scan skips this test, and the loop condition then caps words at 1024 characters.
-            If Not Spec_Preview_scan And num_chars > 32 Then               '04Jul13  FOR PREVIEW MODE 
+            If Not Spec_Preview_scan And num_chars > Word_Length_max Then               '04Jul13  FOR PREVIEW MODE 
                 Call put_error_at_line(spec, "Word is > " & Word_Length_max & " characters")
                 Call BACKUP_CHAR(spec, 1)        '11May09 
                 Exit Do ' ========================================================================== 

@@ -114,10 +114,6 @@ Module SYN_Globals_h
     Public Const Number_of_parts_max As Integer = 25
     Public Const Number_of_part_types_max As Integer = 46
     Public Const Signal_Name_Length_max As Integer = 32
-    ''' <summary>
-    ''' GET_NEXT_WORD uses this only in its error text; its length test is written as 32, so
-    ''' changing this alone changes only the message.
-    ''' </summary>
     Public Const Word_Length_max As Integer = 32
     Public Const Number_of_primitive_inputs_max As Integer = 10
     Public Const Number_of_solutions_max As Integer = 10

@@ -58,7 +58,7 @@ Module SYN_Init_1
         'Permute mode				Permute		Permute		Permute		Permute		Permute		Permute			Permute			Permute
 
         Dim i, itemp As Integer
-        Dim j, k As Boolean
+        Dim swap, swapped As Boolean
         Dim p As PartRecord
 
         ' Netlist order must stay as given, so nothing is sorted then.
@@ -66,30 +66,30 @@ Module SYN_Init_1
 
         ' There are at most count passes, and a pass with no swap ends the sort early.
         For itemp = 0 To Initial_part_name_count_totl - 1
-            k = False
+            swapped = False
             For i = 1 To Initial_part_name_count_totl - 1
-                j = False
+                swap = False
                 'Put the sequential parts at the end, so they will be done last in calnelio-calnelio separation.
-                If Parts_list_Initial(i).Primitive = 10 And Not Parts_list_Initial(i + 1).Primitive = 10 Then
-                    j = True
-                ElseIf (Parts_list_Initial(i).Primitive = 10 And Parts_list_Initial(i + 1).Primitive = 10) Or (Not Parts_list_Initial(i).Primitive = 10 And Not Parts_list_Initial(i + 1).Primitive = 10) Then
+                If Parts_list_Initial(i).Primitive = calnelio And Not Parts_list_Initial(i + 1).Primitive = calnelio Then
+                    swap = True
+                ElseIf (Parts_list_Initial(i).Primitive = calnelio And Parts_list_Initial(i + 1).Primitive = calnelio) Or (Not Parts_list_Initial(i).Primitive = calnelio And Not Parts_list_Initial(i + 1).Primitive = calnelio) Then
                     ' When both sides are the same kind, fewer inputs come first, then lower
                     ' Pts_Permute_order. Strict comparisons leave equal keys in place, so their
                     ' order is kept.
                     If Parts_list_Initial(i).Input_count > Parts_list_Initial(i + 1).Input_count _
                     Or (Parts_list_Initial(i).Input_count = Parts_list_Initial(i + 1).Input_count And Parts_list_Initial(i).Pts_Permute_order > Parts_list_Initial(i + 1).Pts_Permute_order) Then
-                        j = True
+                        swap = True
                     End If
                 End If
-                If j Then
+                If swap Then
                     ' Whole records are swapped so name, range and counts stay together.
                     p = Parts_list_Initial(i)				 'Swap parts_list_initials.
                     Parts_list_Initial(i) = Parts_list_Initial(i + 1)
                     Parts_list_Initial(i + 1) = p
-                    k = True
+                    swapped = True
                 End If
             Next i
-            If Not k Then Exit For
+            If Not swapped Then Exit For
         Next itemp
     End Sub
 
@@ -133,10 +133,10 @@ Module SYN_Init_1
         sy_put_mgr(s)
 
         ' Inputs occupy Source 4 to xstimLast. With xstimLast below 4, only the count is written.
-        For i = 4 To xstimLast
+        For i = xstimFirst To xstimLast
             ' A run of neighbouring inputs with waveform class 0 shares one pair of brackets.
             ' Classes 0, 0, 1 for a, b, c print as [a, b], c.
-            If Xstim_waveform_classif(i) = 0 And (i = 4 Or Not Xstim_waveform_classif(i - 1) = 0) Then
+            If Xstim_waveform_classif(i) = 0 And (i = xstimFirst Or Not Xstim_waveform_classif(i - 1) = 0) Then
                 sy_put_mgr("[")
             End If
 
@@ -178,19 +178,19 @@ Module SYN_Init_1
                 End If
                 ' Primitive 3 maxima are also summed into Inverter_Part_count_hi_totl, which
                 ' likewise accumulates.
-                If Parts_list_Initial(i).Primitive = 3 Then Inverter_Part_count_hi_totl = Inverter_Part_count_hi_totl + Parts_list_Initial(i).Part_count_hi
+                If Parts_list_Initial(i).Primitive = Logic_Primitive_type.inv_gate Then Inverter_Part_count_hi_totl = Inverter_Part_count_hi_totl + Parts_list_Initial(i).Part_count_hi
             Next i
             ' Only the maximum is clamped. For example, ranges 0-20 and 1-10 give LO 1 and HI 30,
             ' and HI then becomes 25.
-            If Part_range_HI > 25 Then
-                Part_range_HI = 25
+            If Part_range_HI > Number_of_parts_max Then
+                Part_range_HI = Number_of_parts_max
             End If
         End If
 
         ' The minimum is not clamped. A total minimum over 25, or a netlist of more than 25 parts,
         ' ends the run.
-        If Part_range_LO > 25 Then
-            s = "minimum number of parts exceeds the limit of " & CStr(25)
+        If Part_range_LO > Number_of_parts_max Then
+            s = "minimum number of parts exceeds the limit of " & CStr(Number_of_parts_max)
             put_error_and_quit(s)
         End If
 
@@ -203,7 +203,7 @@ Module SYN_Init_1
 
         ' The header part list prints only for SYN with result 3, and only in the first netlist
         ' section.
-        If NETLIST_specified And spec.app = apptool.SYN And Current_Syn_Result = 3 Then
+        If NETLIST_specified And spec.app = apptool.SYN And Current_Syn_Result = syn_result_enum.WAV_err Then
             '  Netlist Section 1 finding.
             If Netlist_Section_count = 1 Then
                 infcount = Initial_part_name_count_totl_SYN_Header
@@ -264,10 +264,10 @@ Module SYN_Init_1
                 If Not Filter_Skip_SW(3) And parts_mode = aparts Then
                     If i > 1 Then
                         If i - 1 > 0 Then
-                            If Not (Parts_list(i).Primitive = 3 Or Parts_list(i).Primitive = 2) Then 'not (buf or inv)
+                            If Not (Parts_list(i).Primitive = Logic_Primitive_type.inv_gate Or Parts_list(i).Primitive = Logic_Primitive_type.buf_gate) Then 'not (buf or inv)
                                 'if add "or (input.part = part)"  then removes some duplication.
                                 'xor,xnor:  not added here nor in comb_ckts mn.
-                                If (Parts_list(i - 1).Part = Parts_list(i).Part) Or (combinational_ckt_with_all_xor_xnor_inv = True And Parts_list(i - 1).Primitive = 6 And Parts_list(i).Primitive = 9) Then
+                                If (Parts_list(i - 1).Part = Parts_list(i).Part) Or (combinational_ckt_with_all_xor_xnor_inv = True And Parts_list(i - 1).Primitive = Logic_Primitive_type.xor_gate And Parts_list(i).Primitive = Logic_Primitive_type.xnor_gate) Then
                                     If in_count = Parts_list(i).Input_count Then
                                         Input_pin(j).Duplicate_part = 3
                                     Else
@@ -293,7 +293,7 @@ Module SYN_Init_1
                 Input_pin(j).Last_input_col = Input_pin(j).First_input_col + Parts_list(i).Input_count - 1
                 Input_pin(j).Inverts = Parts_list(i).Inverts
                 Input_pin(j).Pin_name = 0
-                If Parts_list(i).Primitive = 10 Then
+                If Parts_list(i).Primitive = calnelio Then
                     ' Sequential pins take their name from the letter of Primitive_name_D_K_CP at
                     ' this pin's position. Any other letter leaves Pin_name 0.
                     primitive_name_temp = UCase(Mid(Primitive_name_D_K_CP, in_count, 1))
@@ -473,21 +473,21 @@ Module SYN_Init_1
     ''' </summary>
     Private Sub Compute_Filter_enables()
         'Simplifies the column averaging of filters in SOLScol_mn.
-        Filter_Enable(comperm) = Not Filter_Skip_SW(0)
+        Filter_Enable(comperm) = Not Filter_Skip_SW(comperm)
         Filter_Enable_Out_dedic = Not Filter_Skip_SW(1) And OUT_Dedicated_SW
         ' Off when a sync ff of calnelio_ic_min inputs is set, or when exactly one such calnelio_ exists.
         Filter_Enable_Out_synch_1 = Not Filter_Skip_SW(1) And OUT_Synchronous_SW And _
         Not FF_sync_SW(calnelio_ic_min) And Not (Parts_List_Primitive_count(calnelio_, calnelio_ic_min) = 1)
         ' And binds tighter than Or. With output synch on, this needs more than one clock type.
         ' With it off, it needs at least one entry in Parts_List_Primitive_count(10, 2).
-        Filter_Enable_Out_synch_2 = Not Filter_Skip_SW(1) And Sequential_Circuit And (OUT_Synchronous_SW And IN_SIGNAL_clk_type_count > 1 Or Not OUT_Synchronous_SW And Parts_List_Primitive_count(10, 2) >= 1)
+        Filter_Enable_Out_synch_2 = Not Filter_Skip_SW(1) And Sequential_Circuit And (OUT_Synchronous_SW And IN_SIGNAL_clk_type_count > 1 Or Not OUT_Synchronous_SW And Parts_List_Primitive_count(calnelio_, 2) >= 1)
         ' On only in aparts mode and with at least one part.
-        Filter_Enable(ckt_using_all_inputs) = Not Filter_Skip_SW(4) And parts_mode = aparts And Part_count_totl > 0
-        Filter_Enable(and_or_all_cmplmted_pair) = Not (Filter_Skip_SW(5) Or And_Or_ALL_ckt)
-        Filter_Enable(all_outputs) = Not (Filter_Skip_SW(6) Or And_Or_ALL_ckt)
+        Filter_Enable(ckt_using_all_inputs) = Not Filter_Skip_SW(ckt_using_all_inputs) And parts_mode = aparts And Part_count_totl > 0
+        Filter_Enable(and_or_all_cmplmted_pair) = Not (Filter_Skip_SW(and_or_all_cmplmted_pair) Or And_Or_ALL_ckt)
+        Filter_Enable(all_outputs) = Not (Filter_Skip_SW(all_outputs) Or And_Or_ALL_ckt)
         ' Reads as skip 8 Or (And_Or_ALL_ckt And Combinational_Circuit). Unlike the two filters
         ' above, And_Or_ALL_ckt alone does not disable it.
-        Filter_Enable(upstream_cfo_src_must_be_inverted) = Not (Filter_Skip_SW(8) Or And_Or_ALL_ckt And Combinational_Circuit)
+        Filter_Enable(upstream_cfo_src_must_be_inverted) = Not (Filter_Skip_SW(upstream_cfo_src_must_be_inverted) Or And_Or_ALL_ckt And Combinational_Circuit)
     End Sub
 
 
@@ -506,7 +506,7 @@ Module SYN_Init_1
                     aSyn(i, j) = BIT_ARRAY(i)
                     ' Reads Source, so Build_Source_array must run first. Only primitive 10 parts
                     ' with fewer than 4 inputs get a dF bit; others get 0.
-                    If Source(xstimLast + i).Primitive = 10 And Source(xstimLast + i).Input_count < 4 Then
+                    If Source(xstimLast + i).Primitive = calnelio And Source(xstimLast + i).Input_count < 4 Then
                         dF(i, j) = BIT_ARRAY(i)
                     Else
                         dF(i, j) = 0
@@ -535,7 +535,7 @@ Module SYN_Init_1
             'This is to find the first ff.  search only the edge-triggered
             'JK ok to search through CALNELIO.
             For i = 1 To Part_count_totl
-                If Parts_list(i).Logic_class = 3 Then
+                If Parts_list(i).Logic_class = Sequential_logic_class Then
                     Edge_trig_ff_First_Parts_list_index = i
                     Exit For
                 End If

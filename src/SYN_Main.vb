@@ -13,8 +13,8 @@ Module SYN_Main
 		Next Source_index
 
 		' This is set after the Initialize loop, which would otherwise reset it.
-		Source(39).Logic_class = 1
-		Source(39).Primitive = 11
+		Source(OUT_sig).Logic_class = Logic_class_type.wire
+		Source(OUT_sig).Primitive = Logic_Primitive_type.OUT_pin
 
 		' The bound comes from Source(0), so Source(1) and Source(2) need vectors at least that
 		' long. They hold constant L0 and L1.
@@ -25,7 +25,7 @@ Module SYN_Main
 
 		' The loop starts at 4 because slots 1-3 get fixed L0, L1 and Lx values below. Slot 0 is
 		' left as is.
-		For i = 4 To UBound(Source_vector_current)
+		For i = xstimFirst To UBound(Source_vector_current)
 			Source_vector_current(i) = Sh
 			Source_vector_next(i) = Sl
 			Source_vector_previous(i) = Su
@@ -127,8 +127,8 @@ Module SYN_Main
 		Spec_Preview_scan = False
 		Comment_inx = -1
 
-		Dim Circuit_works, Part_inst As String
-		Dim Cir_Sect, i, ii, Period_inx As Integer
+		Dim Circuit_netlist, Part_inst As String
+		Dim Cir_Sect, i, ii, Space_inx As Integer
 		Dim Err_msg As String
 
 		' Each check jumps straight to Cont6, so at most one of these messages is reported before
@@ -155,8 +155,8 @@ Cont6:	Call QUIT_if_Errors()
 
 		' And binds tighter than Or, so this reads NETLIST_SECTION_found Or (SYN And
 		' Current_Syn_Result = 3).
-		If (NETLIST_SECTION_found Or spec.app = apptool.SYN And Current_Syn_Result = 3) Then NETLIST_specified = True
-		Option_ON(7) = (Not NETLIST_specified) And Not Option_ON(5)
+		If (NETLIST_SECTION_found Or spec.app = apptool.SYN And Current_Syn_Result = syn_result_enum.WAV_err) Then NETLIST_specified = True
+		Option_ON(SOLUTION_A) = (Not NETLIST_specified) And Not Option_ON(SOLUTION_S)
 
 		Call spec.Initialize(spec.app)
 
@@ -168,7 +168,7 @@ Cont6:	Call QUIT_if_Errors()
 		' When Current_Syn_Result is 3, netlists are rebuilt from the stored solution queue: each
 		' solution becomes one parts section, and its netlist string is parsed into netlist
 		' entries.
-		If (spec.app = apptool.SYN And Current_Syn_Result = 3) Then
+		If (spec.app = apptool.SYN And Current_Syn_Result = syn_result_enum.WAV_err) Then
 			Parts_Section_count = Circuit_solutions_count
 			For Cir_Sect = 1 To Parts_Section_count
 				Initial_part_name_count_totl_Array(Cir_Sect) = Solution_part_count_Q(Cir_Sect)
@@ -180,32 +180,32 @@ Cont6:	Call QUIT_if_Errors()
 			For Cir_Sect = 1 To Parts_Section_count
 				Netlist_number_inx = 0
 				Netlist_Section_count = Cir_Sect
-				Circuit_works = netlist_Circuit_works(Cir_Sect)
-				Circuit_works = Single_Space(Circuit_works)
+				Circuit_netlist = netlist_Circuit_works(Cir_Sect)
+				Circuit_netlist = Single_Space(Circuit_netlist)
 				' Commas become separators, so "L,3 H" gives the tokens L, 3 and H, which load
 				' entries 1, 6 and 2.
-				Circuit_works = Trim(Replace(Circuit_works, ",", " "))
+				Circuit_netlist = Trim(Replace(Circuit_netlist, ",", " "))
 				Do
-					Period_inx = InStr(Circuit_works, " ")
-					If (Period_inx = 0) Then
-						If (Circuit_works = "") Then Exit Do
-						Part_inst = Circuit_works
-						Circuit_works = ""
+					Space_inx = InStr(Circuit_netlist, " ")
+					If (Space_inx = 0) Then
+						If (Circuit_netlist = "") Then Exit Do
+						Part_inst = Circuit_netlist
+						Circuit_netlist = ""
 					Else
-						Part_inst = Left(Circuit_works, Period_inx - 1)
-						Circuit_works = Mid(Circuit_works, Period_inx + 1)
+						Part_inst = Left(Circuit_netlist, Space_inx - 1)
+						Circuit_netlist = Mid(Circuit_netlist, Space_inx + 1)
 					End If
 					If (Part_inst = "L") Then
-						Call load_netlist_array(1)
+						Call load_netlist_array(Logic_0)
 					ElseIf (Part_inst = "H") Then
-						Call load_netlist_array(2)
+						Call load_netlist_array(Logic_1)
 					ElseIf (Part_inst = "X") Then
-						Call load_netlist_array(3)
+						Call load_netlist_array(Logic_x)
 					Else
 						' Numeric tokens are shifted by 3 so they follow the fixed codes 1-3 for
 						' L, H and X. A non-numeric token makes CInt raise, and control goes to
 						' SYN_2_Err.
-						Call load_netlist_array(CInt(Part_inst) + 3)
+						Call load_netlist_array(CInt(Part_inst) + xstimFirstMinus1)
 					End If
 				Loop
 			Next Cir_Sect
@@ -272,7 +272,7 @@ Cont6:	Call QUIT_if_Errors()
 
 			' The header list is a copy taken before Process_Parts_list_Initial_1, and only the
 			' copy is sorted.
-			If (spec.app = apptool.SYN And Not (Current_Syn_Result = 3)) Then
+			If (spec.app = apptool.SYN And Not (Current_Syn_Result = syn_result_enum.WAV_err)) Then
 				Initial_part_name_count_totl_SYN_Header = Initial_part_name_count_totl
 				For i = 1 To Initial_part_name_count_totl_SYN_Header
 					Parts_list_Initial_SYN_Header(i) = Parts_list_Initial(i)
@@ -306,7 +306,7 @@ Cont6:	Call QUIT_if_Errors()
 				' The next count is tried only if skipping is forced, no solution exists yet, or
 				' the previous round set the permutation flag. The flag is cleared before each
 				' round so it reflects that round alone.
-				If (Filter_Skip_SW(0) Or Circuit_solutions_count = 0 Or Parts_list_permutation_OK_was_set_at_least_Once) Then
+				If (Filter_Skip_SW(comperm) Or Circuit_solutions_count = 0 Or Parts_list_permutation_OK_was_set_at_least_Once) Then
 					If (SW_Dev_command_line_option) Then Call sy_put_line_mgr("")
 					Parts_list_permutation_OK_was_set_at_least_Once = False
 					Call PERMUTE_PARTS_LIST_and_SYNTHESIZE_DESIGN(spec)

@@ -34,22 +34,21 @@ Module SYN_Pts_lmt
     '****************************************************************************************
     Private Function calnelio_snk_count_correction() As Integer
 
-        Dim loop_end, J As Integer
+        Dim loop_size As Integer
 
         ' Example: calnelio_ic_min = 3, OUT_Synchronous_SW on, FF_sync_SW(3) off, no synced DFFs. The
         ' correction is 1 + 1 + (3 - 2) = 3.
         calnelio_snk_count_correction = 0
         ' Every CALNELIO whose input count (2 to 4) has FF_sync_SW set gives up one sink.
-        For loop_end = 2 To 4
-            If FF_sync_SW(loop_end) = True Then
-                calnelio_snk_count_correction = calnelio_snk_count_correction + Parts_List_Primitive_count(10, loop_end)
+        For loop_size = 2 To 4
+            If FF_sync_SW(loop_size) = True Then
+                calnelio_snk_count_correction = calnelio_snk_count_correction + Parts_List_Primitive_count(10, loop_size)
             End If
         Next
         ' One more sink is lost when the output is synchronous but the smallest CALNELIO size is not
         ' synced.
         If FF_sync_SW(calnelio_ic_min) = False And OUT_Synchronous_SW = True Then calnelio_snk_count_correction = calnelio_snk_count_correction + 1
         If OUT_Synchronous_SW = True Then calnelio_snk_count_correction = calnelio_snk_count_correction + 1 + (calnelio_ic_min - 2)
-        J = calnelio_snk_count_correction
 
     End Function
 

@@ -343,7 +343,7 @@ Try_again_if_OUT_sync_on_OK:
             Snk_count_totl = Snk_count_totl + Parts_list(I).Input_count
 
             ' Logic_class 3 marks an edge-triggered part.
-            If Parts_list(I).Logic_class = 3 Then Edge_trig_ff_totl_available = True
+            If Parts_list(I).Logic_class = Sequential_logic_class Then Edge_trig_ff_totl_available = True
         Next
 
         ' CALNELIO outputs add AND-term variables. Example: 3 non-clock stimuli, 2 DFFs, correction 1

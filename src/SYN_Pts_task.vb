@@ -24,7 +24,7 @@ Module SYN_Pts_task
 
         ' Check_if_ESC_key runs only after the counter passes 100000. Otherwise only the counter
         ' advances.
-        If ESC_key_sample_counter > 100000 Then
+        If ESC_key_sample_counter > ESC_key_sample_rate Then
             Check_if_ESC_key(spec)
         Else
             ESC_key_sample_counter = ESC_key_sample_counter + 1
@@ -83,7 +83,7 @@ Module SYN_Pts_task
 
             If Part_counts_are_OK(spec) Then
                 ' Lists needing more than 251 sinks are skipped, not synthesized.
-                If Snk_count_totl > 251 Then
+                If Snk_count_totl > Number_of_sinks_max Then
                     sy_put_line_mgr("Snk_count_totl exceeds Number_of_Sinks_Max")
                     GoTo outta_here
                 End If

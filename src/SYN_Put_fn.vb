@@ -51,9 +51,9 @@ Module SYN_Put_fn
         ElseIf NLst_dupt Then
             ' The L/H/X test still uses Perm_number, but the printed number comes from
             ' Perm_number_dupt.
-            netlist_string = netlist_string & (Perm_number_dupt(n) - 3)
+            netlist_string = netlist_string & (Perm_number_dupt(n) - xstimFirstMinus1)
         Else
-            netlist_string = netlist_string & (Perm_number(n) - 3)
+            netlist_string = netlist_string & (Perm_number(n) - xstimFirstMinus1)
         End If
 
     End Sub
@@ -173,7 +173,7 @@ Module SYN_Put_fn
 
         ' Only logic class 2 with more than 2 inputs gets the count appended, e.g. name "G" with 3
         ' inputs gives "G3".
-        If logic_class = 2 Then
+        If logic_class = Combinational_logic_class Then
             If input_count > 2 Then
                 '' uniquely identifies circuit for les-gates w/ input-count > 2
                 Part_Name_plus_Input_count = RTrim(name_ & input_count)
@@ -279,7 +279,7 @@ Module SYN_Put_fn
 
         ' The suffix is only added past xstimLast, e.g. output_number 10 prints "_7".
         If output_number >= xstimLast + 1 Then
-            sy_put_mgr("_" & (output_number - 3))
+            sy_put_mgr("_" & (output_number - xstimFirstMinus1))
             '' "-3" corrects for different xstlist index vs output value
             '' for Levelling.. must now be aware of xstimLast in part list
         End If

@@ -26,7 +26,7 @@ Module SYN_Sim
     Private Sub Initialize_clocked_flip_flops_to_01x()
 
         Dim j As Integer, i As Integer ' Used as source, part loop-control
-        For i = 4 To xstimLast
+        For i = xstimFirst To xstimLast
             ' Inputs take their tic 1 levels so flip-flop seeding settles against the first
             ' stimulus. Previous gets the same levels below, so previous and current inputs match
             ' at tic 1.
@@ -37,7 +37,7 @@ Module SYN_Sim
             State_change = False
             P_inx = 1
             For i = partFirst To partLast
-                If Source(i).Logic_class = 2 Then
+                If Source(i).Logic_class = Combinational_logic_class Then
                     Flag_0 = 0
                     Flag_1 = 0
                     Flag_x = 0
@@ -58,7 +58,7 @@ Module SYN_Sim
                     Flag_index = Flag_0 + Flag_1 + Flag_x
                     'Get the gate response
                     Logic_response = Gate_Lookup_array(Source(i).Primitive, Flag_index)
-                ElseIf Source(i).Logic_class = 3 Then
+                ElseIf Source(i).Logic_class = Sequential_logic_class Then
                     ' Each edge-triggered flip-flop takes one bit of simulateLoop_count, counted
                     ' from the first one in the parts list, so each counter value gives its own
                     ' start pattern.
@@ -77,7 +77,7 @@ Module SYN_Sim
                 Source_vector_next(i) = Logic_response
             Next
             If j = 1 Then
-                For K = 4 To xstimLast
+                For K = xstimFirst To xstimLast
                     Source_vector_previous(K) = Source_vector_current(K)
                 Next K
             End If
@@ -122,7 +122,7 @@ Module SYN_Sim
         Else
             ' Without edge-triggered flip-flops, the previous levels of inputs and parts start at
             ' x.
-            For Ls = 4 To partLast
+            For Ls = xstimFirst To partLast
                 Source_vector_previous(Ls) = Lx
             Next Ls
         End If
@@ -130,7 +130,7 @@ Module SYN_Sim
         ' Counters for tics 0 to Out_vector_length are zeroed only on the second cut, the only one
         ' that counts them.
         If Simulate_2nd_cut Then
-            For Ls = 4 To partLast
+            For Ls = xstimFirst To partLast
                 For Ly = 0 To Out_vector_length
                     Src_glit(Ls, Ly).Change_count = 0 'Zero the change counters
                     Src_glit(Ls, Ly).Glitch_char = "g" 'Zero the Glitch_char
@@ -151,7 +151,7 @@ Module SYN_Sim
 
         For Ly = 1 To Out_vector_length
             Tic_in_process = Ly
-            For Ls = 4 To xstimLast
+            For Ls = xstimFirst To xstimLast
                 ' In the second cut with HW_Mode, an input that changes between tics counts toward
                 ' that tic's change count. Tic 1 has no earlier tic to compare with.
                 If Simulate_2nd_cut And spec.HW_Mode = True Then
@@ -174,7 +174,7 @@ Module SYN_Sim
                 ' wrong inputs.
                 P_inx = 1
                 For Ls = partFirst To partLast
-                    If Source(Ls).Logic_class = 2 Then
+                    If Source(Ls).Logic_class = Combinational_logic_class Then
                         Flag_0 = 0
                         Flag_1 = 0
                         Flag_x = 0
@@ -192,7 +192,7 @@ Module SYN_Sim
                         Flag_index = Flag_0 + Flag_1 + Flag_x
                         'Get the gate response
                         Logic_response = Gate_Lookup_array(Source(Ls).Primitive, Flag_index)
-                    ElseIf Source(Ls).Logic_class = 3 Then
+                    ElseIf Source(Ls).Logic_class = Sequential_logic_class Then
                         If Source_vector_current(Ls) = L0 Then
                             ' The present output picks a block of 256 in CALNELIO_Lookup_Array (6, 262
                             ' or 518). The input steps below only add or subtract small amounts
@@ -298,7 +298,7 @@ Module SYN_Sim
                 ' In that iteration previous still holds the last tic's inputs, so a change
                 ' between tics is seen once. Later iterations see previous equal to current.
                 If Lz = 1 Then
-                    For K = 4 To xstimLast
+                    For K = xstimFirst To xstimLast
                         Source_vector_previous(K) = Source_vector_current(K)
                     Next K
                 End If
@@ -371,8 +371,8 @@ Module SYN_Sim
 
             If Simulate_2nd_cut And spec.HW_Mode Then
                 If Ly > 1 Then
-                    If Source(39).Vector(Ly - 1) = Lr And
-                    Source(39).Vector(Ly) = Lr Then
+                    If Source(OUT_sig).Vector(Ly - 1) = Lr And
+                    Source(OUT_sig).Vector(Ly) = Lr Then
                         If Source(Perm_number(Snk_count_totl)).Vector(Ly - 1) = L1 And
                            Source(Perm_number(Snk_count_totl)).Vector(Ly) = L0 Then
                             Circuit_works = False
@@ -382,8 +382,8 @@ Module SYN_Sim
                                 Simulation_R_F_error = "Incorrect =_ transition at tic " & Ly
                             End If
                         End If
-                    ElseIf Source(39).Vector(Ly - 1) = Lf And
-                    Source(39).Vector(Ly) = Lf Then
+                    ElseIf Source(OUT_sig).Vector(Ly - 1) = Lf And
+                    Source(OUT_sig).Vector(Ly) = Lf Then
                         If Source(Perm_number(Snk_count_totl)).Vector(Ly - 1) = L0 And
                            Source(Perm_number(Snk_count_totl)).Vector(Ly) = L1 Then
                             Circuit_works = False
@@ -393,7 +393,7 @@ Module SYN_Sim
                                 Simulation_R_F_error = "Incorrect _= transition at tic " & Ly
                             End If
                         End If
-                    ElseIf Source(39).Vector(Ly) = L_R Then
+                    ElseIf Source(OUT_sig).Vector(Ly) = L_R Then
                         If Source(Perm_number(Snk_count_totl)).Vector(Ly - 1) = L0 And
                        Source(Perm_number(Snk_count_totl)).Vector(Ly) = L1 Then
                             ' G_ramp_up spans tics. The first output transition inside an L_R run
@@ -414,7 +414,7 @@ Module SYN_Sim
                         End If
                         ' At the last tic this reads Vector(Out_vector_length + 1), so
                         ' Source(39).Vector must hold one entry past the last tic.
-                        If Source(39).Vector(Ly + 1) <> L_R Then
+                        If Source(OUT_sig).Vector(Ly + 1) <> L_R Then
                             If G_ramp_up = True Then
                                 G_ramp_up = False
                             Else
@@ -426,7 +426,7 @@ Module SYN_Sim
                                 End If
                             End If
                         End If
-                    ElseIf Source(39).Vector(Ly) = L_F Then
+                    ElseIf Source(OUT_sig).Vector(Ly) = L_F Then
                         If Source(Perm_number(Snk_count_totl)).Vector(Ly - 1) = L1 And
                     Source(Perm_number(Snk_count_totl)).Vector(Ly) = L0 Then
                             If G_ramp_up = False Then
@@ -441,7 +441,7 @@ Module SYN_Sim
                                 End If
                             End If
                         End If
-                        If Source(39).Vector(Ly + 1) <> L_F Then
+                        If Source(OUT_sig).Vector(Ly + 1) <> L_F Then
                             If G_ramp_up = True Then
                                 G_ramp_up = False
                             Else

@@ -165,7 +165,7 @@ Module SYN_Sim_plot
 			Next 
             ' latch name
             ' collect names of output pads, net list and simulated logic
-			Name_length = Len(RTrim(Source(39).Name_))
+			Name_length = Len(RTrim(Source(OUT_sig).Name_))
 			If Name_length > Source_Name_length_max Then
 				Source_Name_length_max = Name_length
 			End If
@@ -181,7 +181,7 @@ Module SYN_Sim_plot
 				If pin_inx >= partFirst Then
 					' This adds room for the index suffix, which is 1-based from Trace_col_1st.
 					' For example, pin 12 gives "9", adding 2.
-					Name_length = Name_length + Len(CStr(pin_inx - 3)) + 1
+					Name_length = Name_length + Len(CStr(pin_inx - xstimFirstMinus1)) + 1
 				End If
 				If Name_length > Source_Name_length_max Then
 					Source_Name_length_max = Name_length
@@ -189,7 +189,7 @@ Module SYN_Sim_plot
 			Next 
             ' latch name
             ' collect names of output pads, net list and simulated logic
-			Name_length = Len(RTrim(Source(39).Name_))
+			Name_length = Len(RTrim(Source(OUT_sig).Name_))
 			If Name_length > Source_Name_length_max Then
 				Source_Name_length_max = Name_length
 			End If
@@ -521,7 +521,7 @@ Module SYN_Sim_plot
 			End If
 		Next 
 		'next we show the final current level vectors on the last  line
-		Print_Signal_Name_and_Waveform(spec, Source(39).Name_, 0, 0, Source(39).Vector)
+		Print_Signal_Name_and_Waveform(spec, Source(OUT_sig).Name_, 0, 0, Source(OUT_sig).Vector)
 		' Comments at location xstimLast - Trace_col_1st + 3 go after the Source(39) row.
 		For next_comment_line_inx = 0 To Comment_inx
 			' comment_locations still =  ?, previous index of added signal COMMENT

@@ -63,14 +63,14 @@ Module SYN_Ssl
 		Dim i_snk As Integer
 		Dim i_src As Integer
 		Dim i_base As Integer
-		Dim First_source As Boolean
+		Dim Complement_only As Boolean
 		Dim Exclude_calnelio_adj_to_calnelio_nxt_SW As Boolean
 		
-		First_source = False
+		Complement_only = False
 		Exclude_calnelio_adj_to_calnelio_nxt_SW = False
 		
 		i_base = 1 ' Start of Snk SSL Base list
-		If SYN_Globals_h.Parts_mode <> 2 Then Exit Sub
+		If SYN_Globals_h.Parts_mode <> SYN_Vis_glob.aparts Then Exit Sub
 		For i_snk = 1 To SYN_Globals_h.Snk_count_totl
 			Calculate_Dup_part_count(i_snk)
 			' Appending resumes at the first zero within slots 1 to 14 left by
@@ -82,8 +82,8 @@ Module SYN_Ssl
 				End If
 			Next i_src
 			
-			For i_src = 4 To SYN_Globals_h.partLast
-				First_source = False
+			For i_src = SYN_Globals_h.xstimFirst To SYN_Globals_h.partLast
+				Complement_only = False
 				Exclude_calnelio_adj_to_calnelio_nxt_SW = False
 				
 				' With a netlist, each sink keeps only the source its netlist row names for the
@@ -101,7 +101,7 @@ Module SYN_Ssl
 				' Applies when sink 1 already has stimuli, every part matches part 1's primitive
 				' and input count, and its first entry is a classified xstim.
 				If i_snk = 1 And i_base > 1 And SYN_Globals_h.Parts_List_Primitive_count(SYN_Globals_h.Parts_list(1).Primitive, SYN_Globals_h.Parts_list(1).Input_count) = SYN_Globals_h.Part_count_totl And SYN_Globals_h.SSL_base_list(1, 1) <= SYN_Globals_h.xstimLast And SYN_Globals_h.Xstim_waveform_classif(SYN_Globals_h.SSL_base_list(1, 1)) > 0 Then
-					If SYN_Vis_glob.Input_pin(i_snk).Logic_class = 2 Then GoTo Skip_primitive
+					If SYN_Vis_glob.Input_pin(i_snk).Logic_class = SYN_Vis_glob.Combinational_logic_class Then GoTo Skip_primitive
 					If SYN_Globals_h.Part_count_totl > 1 Then 
 						If SYN_Vis_glob.Input_pin(i_snk).Part = 50 Then
 							If SYN_Globals_h.FF_sync_SW(2) = True Then GoTo Skip_primitive
@@ -116,7 +116,7 @@ Module SYN_Ssl
 					' On a position-1 pin, sources of the pin's own part above its output number
 					' go only to the complement list.
 					If i_src > SYN_Vis_glob.Input_pin(i_snk).Output_number Then
-						First_source = True
+						Complement_only = True
 					End If
 				End If
 				' A pin's own output is dropped unless Pin_name is 1, and then only its complement
@@ -125,7 +125,7 @@ Module SYN_Ssl
 					If SYN_Vis_glob.Input_pin(i_snk).Pin_name <> 1 Then
 						GoTo Skip_primitive
 					Else
-						First_source = True
+						Complement_only = True
 					End If
 				End If
 				If i_snk <= SYN_Globals_h.Inverter_count_totl And SYN_Globals_h.Source(i_src).Primitive = 3 Then GoTo Skip_primitive
@@ -220,19 +220,19 @@ And_or_OK:
 					' only as complements.
 					If (SYN_Vis_glob.Input_pin(i_snk).Primitive = 5 Or (SYN_Vis_glob.Input_pin(i_snk).Primitive = 4 And SYN_Globals_h.Parts_List_Primitive_count(5, 0) = 0)) Then
 						If SYN_Globals_h.Source(i_src).Primitive = 10 Then
-							First_source = True
+							Complement_only = True
 						End If
 					End If
 				End If
 				
-				If SYN_Vis_glob.Input_pin(i_snk).Logic_class <> 2 Then GoTo Skip_LC_primitive
-				If (SYN_Vis_glob.Input_pin(i_snk).Position > 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = 2) Or (SYN_Vis_glob.Input_pin(i_snk).Input_count = 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = 2) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.Combinational_ckt_must_have_unique_netlist_numbers) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.And_Or_Singleton And (SYN_Vis_glob.Input_pin(i_snk).Primitive = 5 Or (SYN_Vis_glob.Input_pin(i_snk).Primitive = 4 And SYN_Globals_h.Parts_List_Primitive_count(5, 0) = 0))) Then
+				If SYN_Vis_glob.Input_pin(i_snk).Logic_class <> SYN_Vis_glob.Combinational_logic_class Then GoTo Skip_LC_primitive
+				If (SYN_Vis_glob.Input_pin(i_snk).Position > 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = SYN_Vis_glob.permute_) Or (SYN_Vis_glob.Input_pin(i_snk).Input_count = 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = SYN_Vis_glob.permute_) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.Combinational_ckt_must_have_unique_netlist_numbers) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.And_Or_Singleton And (SYN_Vis_glob.Input_pin(i_snk).Primitive = 5 Or (SYN_Vis_glob.Input_pin(i_snk).Primitive = 4 And SYN_Globals_h.Parts_List_Primitive_count(5, 0) = 0))) Then
 					' Sources must exceed the previous sink's first sort entry, so symmetric pins
 					' take ascending sources.
 					If i_src <= SYN_Globals_h.SSL_sort_list(i_snk - 1, 1) Then GoTo Skip_primitive
 				End If  'not(pin_pos > 1...
 Skip_LC_primitive: 
-				If First_source = True Then GoTo Skip_Add_to_SSL
+				If Complement_only = True Then GoTo Skip_Add_to_SSL
 				
 				If SYN_Globals_h.Source(i_src).Primitive = 3 And SYN_Globals_h.NETLIST_specified = False Then GoTo Skip_Add_to_SSL
 				' The output pin never takes a raw stimulus directly.

@@ -123,12 +123,12 @@ Module SYN_Ssl_pp
 
         For k = Snk_count_totl_minus_1 To 1 Step -1
 
-            If Input_pin(k).Logic_class = 2 Then
+            If Input_pin(k).Logic_class = Combinational_logic_class Then
 
                 ' And binds tighter than Or, so this reads as (Position < Input_count Or
                 ' Input_count = 1) with Permute_mode = 2 on pin k + 1 in both halves.
-                If (Input_pin(k).Position < Input_pin(k).Input_count And Input_pin(k + 1).Permute_mode = 2 Or _
-                    Input_pin(k).Input_count = 1 And Input_pin(k + 1).Permute_mode = 2) Then
+                If (Input_pin(k).Position < Input_pin(k).Input_count And Input_pin(k + 1).Permute_mode = permute_ Or _
+                    Input_pin(k).Input_count = 1 And Input_pin(k + 1).Permute_mode = permute_) Then
 
                     For r = 1 To SSL_Src_count_max
 
@@ -315,7 +315,7 @@ Module SYN_Ssl_pp
 
                 num_of_inputs = Input_pin(k).Input_count
 
-                If (Input_pin(k).Logic_class = 2 And Input_pin(k).Position = 1 And _
+                If (Input_pin(k).Logic_class = Combinational_logic_class And Input_pin(k).Position = 1 And _
                     Input_pin(k + num_of_inputs).Duplicate_part > 0) Then
 
                     ' Duplicate inputs 1 to num_of_inputs - 1 are each compared with the second
@@ -468,7 +468,7 @@ Module SYN_Ssl_pp
                         ' After the cuts above, a tie can remain only where the parent's largest
                         ' equals the duplicate's largest. Only ties above 3 on Logic_class 2 pins
                         ' are examined.
-                        If Input_pin(k).Logic_class = 2 And _
+                        If Input_pin(k).Logic_class = Combinational_logic_class And _
                             SSL_dupt_list(k + r, inx_Largest_in_dupt_list(k + r)) = _
                             SSL_dupt_list(k + r + num_of_inputs, _
                             inx_Largest_in_dupt_list(k + r + num_of_inputs)) And _
@@ -820,7 +820,7 @@ Module SYN_Ssl_pp
             delete_flag = False
             ' Starts at 4, so values 1 to 3 are never checked here. partLast must stay within
             ' ssl_tag_cnt's bounds.
-            For k = 4 To partLast Step 1
+            For k = xstimFirst To partLast Step 1
 
                 ' Stimulus numbers with Xstim_waveform_classif 0 are exempt from both checks.
                 If k <= xstimLast Then

@@ -154,12 +154,12 @@ Module SYN_Ssl_pp1
     Public Function Smallest_GT_in_dupt_list(ByRef col As Integer, ByRef Num As Integer) As Integer
 
         Dim j, n_smallest As Integer
-        Dim flag1 As Boolean
+        Dim found As Boolean
 
         'find the lowest dupt_list number in column greater
         'than Num
 
-        flag1 = False
+        found = False
         n_smallest = 0
 
         For j = 1 To SSL_Src_count_max
@@ -169,16 +169,16 @@ Module SYN_Ssl_pp1
                 Exit For
 
             ElseIf SSL_dupt_list(col, j) > Num And _
-                (flag1 = False Or SSL_dupt_list(col, j) < n_smallest) Then
+                (found = False Or SSL_dupt_list(col, j) < n_smallest) Then
 
-                flag1 = True
+                found = True
                 n_smallest = SSL_dupt_list(col, j)
 
             End If
 
         Next j
 
-        If flag1 = False Then
+        If found = False Then
 
             Smallest_GT_in_dupt_list = 0
             Exit Function
@@ -318,7 +318,7 @@ Module SYN_Ssl_pp1
 
         Dim i As Integer
 
-        For i = 10 To 1 Step -1
+        For i = Number_of_primitive_inputs_max To 1 Step -1
 
             If Parts_List_Primitive_count(prim, i) > 0 Then
 

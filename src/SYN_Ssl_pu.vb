@@ -253,7 +253,7 @@ Dflip_end:
     'Called by Setup_inputs_input_by_input (only) via Add_Pullups_and_Grounds (only).
     Private Function Add_Pullups_and_Grounds_Force(ByRef i_snk As Integer, ByRef src_ptr_in As Integer) As Integer
         Dim src_ptr As Integer = src_ptr_in
-        If Input_pin(i_snk).Logic_class = 2 Then                 'If primitive = combinational logic
+        If Input_pin(i_snk).Logic_class = Combinational_logic_class Then                 'If primitive = combinational logic
             src_ptr = Add_GATE_pu_gnd(i_snk, src_ptr, True)
         ElseIf Input_pin(i_snk).Primitive = 10 Then              'primitive type = CALNELIO
             src_ptr = Add_CALNELIO_pu_gnd(i_snk, src_ptr, True)
@@ -267,7 +267,7 @@ Dflip_end:
         Dim src_ptr As Integer = src_ptr_in
         'Not entirely correct!  (Comments = 23 Dec 2009)
         'Does not apply "Simpler_part_already_tried ( )" 
-        If Input_pin(i_snk).Logic_class = 2 Then                 'If primitive = combinational logic
+        If Input_pin(i_snk).Logic_class = Combinational_logic_class Then                 'If primitive = combinational logic
             ' An inverting input, or primitive 6 or 9, is forced at any Position below
             ' Input_count, but only while Part_count_totl exceeds Inverter_Part_count_hi_totl.
             If Part_count_totl > Inverter_Part_count_hi_totl And _
@@ -294,7 +294,7 @@ Dflip_end:
         Dim src_ptr As Integer = src_ptr_in
         ' Every mode other than 2 goes through the forced path, where the simpler-part skip never
         ' applies.
-        If Not Parts_mode = 2 Then
+        If Not Parts_mode = aparts Then
             src_ptr = Add_Pullups_and_Grounds_Force(i_snk, src_ptr)            'Mode at this point behaves like the way that it was in Kosmos. (boolean search)
         Else
             src_ptr = Add_Pullups_and_Grounds_FREE(i_snk, src_ptr)            'Complete part. Or supporting part. i.e.: free standing and/or support.
@@ -316,7 +316,7 @@ Dflip_end:
             Dim k As Integer
             ' The numbers start at 4, so each duplicate code comes from the 100 + 2 * (Num - 1)
             ' rule, with 4 giving 106. If xstimLast is below 4, no source is added.
-            For k = 4 To xstimLast
+            For k = xstimFirst To xstimLast
                 Assign_SSL_numbers(i_snk, src_ptr, k)
                 src_ptr += 1
             Next

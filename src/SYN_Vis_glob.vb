@@ -16,15 +16,15 @@ Module SYN_Vis_glob
     ' Permute_mode values, Parts_mode_type.Normal and Logic_class_type values.
     Public Const permute_ As Integer = 2
     Public Const multipermute_ As Integer = 4
-    Public Const aparts As Integer = 2
-    Public Const Combinational_logic_class As Integer = 2
-    Public Const Sequential_logic_class As Integer = 3
+    Public Const aparts As Integer = Parts_mode_type.Normal
+    Public Const Combinational_logic_class As Integer = Logic_class_type.logic_gate
+    Public Const Sequential_logic_class As Integer = Logic_class_type.edge_trig_ff
 
     ' Primitive numbers.
-    Public Const and_input As Integer = 4
-    Public Const or_input As Integer = 5
-    Public Const calnelio As Integer = 10
-    Public Const calnelio_ As Integer = 10
+    Public Const and_input As Integer = Logic_Primitive_type.and_gate
+    Public Const or_input As Integer = Logic_Primitive_type.or_gate
+    Public Const calnelio As Integer = Logic_Primitive_type.d_flop
+    Public Const calnelio_ As Integer = Logic_Primitive_type.d_flop
 
     ' Pin_name_type values for the letters of Primitive_name_D_K_CP.
     Public Const Name_D As Integer = 1

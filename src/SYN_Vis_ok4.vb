@@ -158,7 +158,7 @@ Module SYN_Vis_ok4
 		If Expander_algorithm_rejects_Next_number Then
 			' This parts set has a repeated series with redundancy
 			' Do not allow this input into the expander gate at this column
-			For x = 4 To partLast
+			For x = xstimFirst To partLast
 				Part_touched_bkfd(x) = False
 			Next x
 			' If a redundant non-commutative set has been selected the first
@@ -171,7 +171,7 @@ Module SYN_Vis_ok4
 		If Expander_algorithm_rejects_Next_number Then
 			' This therm is REDUTANT, do not allow this input into the
 			' expander gate at this column
-			For x = 4 To partLast
+			For x = xstimFirst To partLast
 				Part_touched_bkfd(x) = False
 			Next x
 			Return True

@@ -65,7 +65,7 @@ Module SYN_Vis_ok6
                         PN(i1, Curr_column) = (PN(i1, prev_column) Or PNsrc)
                         If Sequential_Circuit_with_DFFs Then
                             ' Pin_name 1 never adds to aSyn.
-                            If Input_pin(Curr_column).Pin_name = 1 Then
+                            If Input_pin(Curr_column).Pin_name = Pin_name_type.d_pin Then
                                 aSyn(i1, Curr_column) = aSyn(i1, prev_column)
                             Else
                                 If (aSyn(i1, prev_column) And curr_input_part_number_bit) = 0 Then
@@ -98,7 +98,7 @@ Module SYN_Vis_ok6
                 If Combinational_Circuit Then
                     Return True ' Illegal feedback loop detected - FAIL part
                 End If
-                If (Input_pin(Next_column).Pin_name <> 1) Then
+                If (Input_pin(Next_column).Pin_name <> Pin_name_type.d_pin) Then
                     If (aSyn(Next_number - xstimLast, Curr_column) And next_input_part_number_bit) <> 0 Then
                         Return True
                     End If

@@ -73,10 +73,10 @@ Module SYN_Vis_tf1
         Dim Save_FF_data_pin_Found As Boolean
 
         Dim Primitive As Integer
-        Dim Input_count As Integer
+        Dim Driven_output_number As Integer
         Dim Old_Net, Old_Net2, Old_Net3 As Integer
         Primitive = 1
-        Input_count = 0
+        Driven_output_number = 0
 
         '' this part of a previously traced net
         Total_parts_traced += 1
@@ -114,11 +114,11 @@ Module SYN_Vis_tf1
         Composite_Gate_state = Gate_S_M_array1(Composite_Gate_state, Primitive, 0)
         For Input_analyze = 1 To Next_column
             If Perm_number(Input_analyze) = output_number Then
-                Input_count = Input_pin(Input_analyze).Output_number
+                Driven_output_number = Input_pin(Input_analyze).Output_number
                 ' Reset from the values saved on entry for each matching input, so one input's
                 ' data pin or inversion does not carry over into the next input.
                 FF_data_pin_found = Save_FF_data_pin_Found
-                If Input_pin(Input_analyze).Pin_name = 1 Then
+                If Input_pin(Input_analyze).Pin_name = Pin_name_type.d_pin Then
                     FF_data_pin_found = True
                 End If
                 Inverting_part_count_odd = Saved_Inverting_part_count_odd
@@ -126,16 +126,16 @@ Module SYN_Vis_tf1
                     Inverting_part_count_odd = Not Inverting_part_count_odd
                 End If
                 ' Reaching the part on Next_column's input closes the loop.
-                If Input_count = Input_pin(Next_column).Output_number Then
+                If Driven_output_number = Input_pin(Next_column).Output_number Then
                     ' Every part on this path is a primitive 10 with fewer than 4 inputs, and such
                     ' a loop is always rejected.
                     If Calnelio_and_dffc_count = Total_parts_traced Then
                         Trace_fwd_rejects_Next_number = True
                     ElseIf Not FF_data_pin_found Then
-                        Perform_TF_Major_Loop_checks(Input_count)
+                        Perform_TF_Major_Loop_checks(Driven_output_number)
                     End If
-                ElseIf Not Part_touched_rev(Input_count) Then
-                    Trace_Fwd1(Input_count)
+                ElseIf Not Part_touched_rev(Driven_output_number) Then
+                    Trace_Fwd1(Driven_output_number)
                 End If
             End If
             ' The flag is only ever set here, never cleared, so one rejection also ends the loops

@@ -96,7 +96,7 @@ Module SYN_args
 			For my_i = 0 To num_args
 				temp = Input(my_i)
 				If Left(temp, 1) = "?" Then
-					MsgBox(SW_dev_Help_1 & "/p  Print_Signals (Timing Only)" & vbCrLf & "/s  Solution_Simple" & vbCrLf & "/w  Waveform[0123]" & vbCrLf & " ?  Help", MsgBoxStyle.OkOnly, " Logic Synthesis - Control Options")
+					MsgBox(SW_dev_Help_1 & SW_dev_Help_2, MsgBoxStyle.OkOnly, SW_dev_Title)
 					' Error 2100 stops parsing after the help box; the caller handles it.
 					Err.Raise(2100)
 				ElseIf Left(temp, 1) = "/" Then 
@@ -137,13 +137,13 @@ Module SYN_args
 		'   if     printing signals and waveform type is [  1,2,3] then
 		'   override the menu option entries at startup.
 		If spec.Waveform_CmdLine_SW Or (Not spec.Input_Signals And spec.Timing_Format >= 0 And spec.Timing_Format <= 3) Or (spec.Input_Signals And spec.Timing_Format >= 1 And spec.Timing_Format <= 3) Then
-			Option_ON(8) = False
-			Option_ON(9) = False
-			Option_ON(10) = False
-			Option_ON(11) = False
+			Option_ON(WAVEFORM_0) = False
+			Option_ON(WAVEFORM_1) = False
+			Option_ON(WAVEFORM_2) = False
+			Option_ON(WAVEFORM_3) = False
 			
 			' Waveform modes 0 to 3 map to entries 8 to 11, so /w2 leaves only Option_ON(10) set.
-			Option_ON(8 + spec.Waveform_print_mode) = True
+			Option_ON(WAVEFORM_0 + spec.Waveform_print_mode) = True
 		End If
 	End Sub
 	
@@ -172,16 +172,16 @@ Module SYN_args
 					Case "s" '
 						Help_Sections_SW = True
 						' Of entries 4 to 7, /s leaves only entry 5 set.
-						Option_ON(4) = False
-						Option_ON(5) = True
-						Option_ON(6) = False
-						Option_ON(7) = False
+						Option_ON(SOLUTION_F) = False
+						Option_ON(SOLUTION_S) = True
+						Option_ON(SOLUTION_E) = False
+						Option_ON(SOLUTION_A) = False
 						
 					Case "w" '
 						spec.Waveform_CmdLine_SW = True
 						
 					Case Else
-						MsgBox(SW_dev_Help_1 & "/p  Print_Signals (Timing Only)" & vbCrLf & "/s  Solution_Simple" & vbCrLf & "/w  Waveform[0123]" & vbCrLf & " ?  Help", MsgBoxStyle.OkOnly, " Logic Synthesis - Control Options")
+						MsgBox(SW_dev_Help_1 & SW_dev_Help_2, MsgBoxStyle.OkOnly, SW_dev_Title)
 						Err.Raise(2100)
 				End Select
 			End If

@@ -31,8 +31,8 @@ Module SYN_Ff_init
 
         ' Stops one tic short of the end because the edge tests read tic + 1.
         For tic = 1 To Out_vector_length - 1
-            For stim = 4 To xstimLast
-                If Source(stim).Signal_type = 1 And Xstim_qualifies_as_calnelio_Output_clk(stim) Then '  /* an actual good :clk */
+            For stim = xstimFirst To xstimLast
+                If Source(stim).Signal_type = Signal_type_type.clk And Xstim_qualifies_as_calnelio_Output_clk(stim) Then '  /* an actual good :clk */
                     If Not Pos_clk_edge(stim, tic) Then Continue For  '$$$mod '$$$cp mod
                     first_out_sync_clk_edge_tic = tic
                     execute_abort = True
@@ -102,7 +102,7 @@ Module SYN_Ff_init
             If Source(39).Vector(tic) = Lx Then
                 x_found = True
                 x_search_complete = False '$$$7.10.11
-                For stim = 4 To xstimLast
+                For stim = xstimFirst To xstimLast
                     If Source(stim).Vector(tic) = Lx Then
                         x_search_complete = True
                         Exit For

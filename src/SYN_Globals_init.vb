@@ -303,7 +303,7 @@ Module SYN_Globals_init
         View_IN_OUT_Quit = False
         WARNING_Parts_not_zero = False
 
-        xstimLast = 3
+        xstimLast = xstimFirstMinus1
 
         Xstims_clk_OK_as_OUT_pin_calnelio_clk = 0
         Xstims_left_to_be_used_max = 0
@@ -351,7 +351,7 @@ Module SYN_Globals_init
         For j = 0 To UBound(Option_ON)
             Option_ON(j) = False
         Next j
-        Option_ON(11) = True ' advanced initial condition mode
+        Option_ON(WAVEFORM_3) = True ' advanced initial condition mode
 
         ' Only indices 1 to 10 are filled, and row and column 0 keep their old values. Every pair
         ' defaults to One, so the four X entries below must come after this loop or they are
