@@ -263,10 +263,8 @@ Friend Class frmBoolWindow
         ' and bq_Fall_thru_and_Terminate is raised instead. Both exits of cmdDoIt_Click must
         ' re-enable Go, or this handler cancels every later close.
         If cmdDoIt.Enabled Then
-            Dim bool_tmp As Boolean
-            bool_tmp = Save_Changes_Query()
-            Save_Changes_Query_Answer_Is_Cancel = bool_tmp
-            If Not bool_tmp Then
+            Save_Changes_Query_Answer_Is_Cancel = Save_Changes_Query()
+            If Not Save_Changes_Query_Answer_Is_Cancel Then
                 SaveConfig()
                 'UPGRADE_ISSUE: Unload statement is not supported. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="central-issues-of-migration-to-vbnet_A9E4979A-37FA-4718-9994-97DD76ED70A7"'
                 frmBoolHelp.Close()
@@ -680,7 +678,7 @@ Err_mnuSaveOutput_Click:
 
         Dim my_SpecRecord As SpecRecord
         Dim Line_offset As Integer
-        Dim Unselected_lines As Boolean
+        Dim Selection_has_terminator As Boolean
 
         On Error GoTo L0
         ' Re-entry guard. The button stays disabled and greyed for the whole run and turns green
@@ -689,7 +687,7 @@ Err_mnuSaveOutput_Click:
             Exit Sub
         Else
             cmdDoIt.Enabled = False
-            cmdDoIt.BackColor = Color.FromArgb(CType(224, Integer), CType(224, Integer), CType(224, Integer))
+            cmdDoIt.BackColor = Color.FromArgb(224, 224, 224)
         End If
         ' Lets the greyed button repaint before the call into BEQ holds the UI thread.
         Application.DoEvents()
@@ -714,8 +712,8 @@ Err_mnuSaveOutput_Click:
         ' processed.
         If (InStr(txtEquation.Text, ";") >= 1) Or (InStr(txtEquation.Text, ".") >= 1) Then
             If txtEquation.SelectionLength > 0 Then
-                Unselected_lines = (InStr(txtEquation.SelectedText, ";") >= 1) Or (InStr(txtEquation.SelectedText, ".") >= 1)
-                If Unselected_lines And (Len(txtEquation.SelectedText) >= 4) Then
+                Selection_has_terminator = (InStr(txtEquation.SelectedText, ";") >= 1) Or (InStr(txtEquation.SelectedText, ".") >= 1)
+                If Selection_has_terminator And (Len(txtEquation.SelectedText) >= 4) Then
                     in_line = txtEquation.SelectedText
                     ' Zero-based line of the selection start, so line numbers in the output refer
                     ' to the full input. For example, a selection starting on the third line gives
@@ -790,7 +788,7 @@ Err_mnuSaveOutput_Click:
         txtResult.LoadFile(BEQ_Output_File_PathName, RichTextBoxStreamType.PlainText)
         txtResult.Focus()
         cmdDoIt.Enabled = True
-        cmdDoIt.BackColor = Color.FromArgb(CType(0, Integer), CType(255, Integer), CType(0, Integer))
+        cmdDoIt.BackColor = Color.FromArgb(0, 255, 0)
         Exit Sub
 
 ' The error path mirrors the normal ending: flush, close, load whatever was written, and re-enable
@@ -803,7 +801,7 @@ L0:
         FileClose(bq_Output_FileNumber)
         txtResult.LoadFile(BEQ_Output_File_PathName, RichTextBoxStreamType.PlainText)
         cmdDoIt.Enabled = True
-        cmdDoIt.BackColor = Color.FromArgb(CType(0, Integer), CType(255, Integer), CType(0, Integer))
+        cmdDoIt.BackColor = Color.FromArgb(0, 255, 0)
         Exit Sub
 
     End Sub
@@ -1129,15 +1127,15 @@ L0:
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        Dim output_is_pending As Boolean
+        Dim save_is_pending As Boolean
         ' Runs every 200 ms and keeps toolbar state in line with focus, selection, clipboard and
         ' the unsaved-changes test.
         If Not ToolStripComboBox1_Change_in_Process Then ToolStripComboBox1.Text = "Boolean"
         ' The PLA table is offered only with Minimize or Invert & Minimize.
         cbTruthTablePLA.Enabled = bq_MINIMIZE_EQUATION Or bq_INVERT_EQUATION
-        output_is_pending = Spec_Text_after_Load_or_Save <> txtEquation.Text
-        SaveToolStripButton.Enabled = output_is_pending
-        mnuSave.Enabled = output_is_pending
+        save_is_pending = Spec_Text_after_Load_or_Save <> txtEquation.Text
+        SaveToolStripButton.Enabled = save_is_pending
+        mnuSave.Enabled = save_is_pending
 
         SaveToolStripButton2.Enabled = txtResultText_is_not_Empty
         PrintPreviewToolStripButton2.Enabled = txtResultText_is_not_Empty

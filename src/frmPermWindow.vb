@@ -623,7 +623,7 @@ L0:     MsgBox(Err.Description)
             If PERM_Option_MapNames And (PERM_Option_Align) Then                 'Updated for version 3.3, adds spaces to individual columns
                 ' Each mapped name is padded to the longest name plus num_spaces. For example,
                 ' with a longest name of 5 and "Bob", the padding is 5 + 1 - 3 = 3 spaces.
-                spaces = CStr(New String(" "c, CInt(Max_length_of_Perm_string + num_spaces - Len(Map_Array(Z)))))
+                spaces = New String(" "c, CInt(Max_length_of_Perm_string + num_spaces - Len(Map_Array(Z))))
                 z_string = z_string & Map_Array(Z) & spaces
             ElseIf PERM_Option_Space Then                                        'Updated for version 3.3, adds space between each column
                 spaces = " "

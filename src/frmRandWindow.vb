@@ -287,7 +287,7 @@ MapFile_Error:
             Rand_Error_Detected = True
         End If
 
-        Dim No_Constraints_selected As Boolean = False
+        Dim Constraint_selected As Boolean = False
 
         Dim Random_Number_Selection As Integer
         Dim LoopControl As Integer
@@ -310,10 +310,10 @@ MapFile_Error:
         If RAND_Option_Unique Then
             RAND_Header = RAND_Header + " : UNIQUE"
             ' The header says NO CONSTRAINTS only when Unique is off.
-            No_Constraints_selected = True
+            Constraint_selected = True
         End If
 
-        If No_Constraints_selected = False Then
+        If Constraint_selected = False Then
             RAND_Header = RAND_Header + ": NO CONSTRAINTS"
         End If
 
@@ -550,7 +550,7 @@ Block_Input_Error:
     ''' Character offset into the print text, kept between PrintPage calls of one job. It goes back
     ''' to 0 after the last page so the next job starts at the beginning.
     ''' </summary>
-    Dim g As Integer
+    Dim print_char_pos As Integer
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
@@ -593,23 +593,23 @@ Block_Input_Error:
 
         ' Measures with the same font, size and format used to draw, so chars_fitted marks where
         ' the next page starts. With 10,000 characters and 3,000 per page, pages begin at offsets
-        ' 0, 3,000, 6,000 and 9,000. Mid is 1-based, hence g + 1.
+        ' 0, 3,000, 6,000 and 9,000. Mid is 1-based, hence print_char_pos + 1.
         e.Graphics.MeasureString(Mid(
-            print_text, g + 1),
+            print_text, print_char_pos + 1),
             font,
             New SizeF(Line_Width, line_height),
             format, chars_fitted, lines_filled)
 
         'Print this page
-        e.Graphics.DrawString(Mid(print_text, g + 1), font, Brushes.Black, rect_print, format)
+        e.Graphics.DrawString(Mid(print_text, print_char_pos + 1), font, Brushes.Black, rect_print, format)
         font.Dispose() : format.Dispose()
 
-        g = g + chars_fitted
-        If g < print_text.Length Then  'This checks for all text done
+        print_char_pos = print_char_pos + chars_fitted
+        If print_char_pos < print_text.Length Then  'This checks for all text done
             e.HasMorePages = True 'This says to keep printing
         Else
             e.HasMorePages = False
-            g = 0
+            print_char_pos = 0
         End If
 
     End Sub
@@ -712,16 +712,16 @@ Block_Input_Error:
     ''' exists, and the caption follows the file.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim temp_enabled As Boolean
+        Dim MapFile_Exists As Boolean
         If Not ToolStripComboBox1_Change_in_Process Then
             ToolStripComboBox1.Text = "Random"
         End If
         CopyToolStripButton.Enabled = (txtResult.SelectionLength > 0)
 
-        temp_enabled = File_Exists(MapFile_Path, False)
-        cbMapNames.Enabled = temp_enabled
+        MapFile_Exists = File_Exists(MapFile_Path, False)
+        cbMapNames.Enabled = MapFile_Exists
 
-        If temp_enabled Then
+        If MapFile_Exists Then
             Update_Form_Caption()
         Else
             Me.Text = " Random Number Generator"

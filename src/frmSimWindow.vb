@@ -92,13 +92,12 @@ Friend Class frmSimWindow
         ' Setting the controls here raises their CheckedChanged handlers, which write the same
         ' values back.
         cbFormatOnly.Checked = Str_Config(32)
-        Dim svalue As String = Str_Config(33)
-        Select Case svalue
-            Case "0" : optWave0.Checked = "1"
-            Case "1" : optWave1.Checked = "1"
-            Case "2" : optWave2.Checked = "1"
-            Case "3" : optWave3.Checked = "1"
-            Case "4" : optWave4.Checked = "1"
+        Select Case Str_Config(33)
+            Case "0" : optWave0.Checked = True
+            Case "1" : optWave1.Checked = True
+            Case "2" : optWave2.Checked = True
+            Case "3" : optWave3.Checked = True
+            Case "4" : optWave4.Checked = True
         End Select
         ' Reopens the last spec file only if its path is stored and Dir finds the file.
         If Not Str_Config(34) = "" And Not Dir(Str_Config(34)) = "" Then
@@ -139,7 +138,7 @@ Friend Class frmSimWindow
         mnuSaveOutput.Enabled = False
         mnuPrintOutput.Enabled = False
 
-        Current_Sim_Result = 0
+        Current_Sim_Result = sim_result_enum.Initial
 
         ' Dialogs start in the examples folder when it exists, or in the last spec's folder when
         ' one was reopened.
@@ -162,11 +161,8 @@ Friend Class frmSimWindow
 
         ' Only file drops are handled here, and only the first file; directories are ignored.
         ' Other data, such as text dragged inside the box, is allowed to move.
-        Dim dataPresent As Boolean = e.Data.GetDataPresent(DataFormats.FileDrop)
-        If dataPresent Then
-            Dim s() As String
-            s = CType(e.Data.GetData(DataFormats.FileDrop), String())
-            Dim FileName As String = s(0)
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            Dim FileName As String = CType(e.Data.GetData(DataFormats.FileDrop), String())(0)
 
             If Not Directory.Exists(FileName) Then
                 ' The extension is taken without its dot and lower-cased, so Spec.TXT gives txt.
@@ -180,7 +176,7 @@ Friend Class frmSimWindow
                         txtEquation.LoadFile(FileName, RichTextBoxStreamType.PlainText)
                         Spec_Text_after_Load_or_Save = txtEquation.Text
                         txtResult.Text = "" : txtResultText_is_not_Empty = False
-                        Current_Sim_Result = 0
+                        Current_Sim_Result = sim_result_enum.Initial
                         mnuSaveOutput.Enabled = False
                         mnuPrintOutput.Enabled = False
                         Rqmts_Spec_File_Name = FileName
@@ -285,11 +281,10 @@ Friend Class frmSimWindow
         ' A disabled Go button means a run is in progress. The close is then cancelled and
         ' Fall_thru_and_Terminate is set instead of closing the form mid-run.
         If cmdDoIt.Enabled Then
-            Dim cancel_status As Boolean = Save_Changes_Query()
-            cancel = cancel_status
+            cancel = Save_Changes_Query()
             ' Settings are saved and the help window is closed only when the user did not cancel
             ' the save prompt.
-            If Not cancel_status Then
+            If Not cancel Then
                 SaveConfig()
                 frmSimHelp.Close()
             End If
@@ -393,7 +388,7 @@ Friend Class frmSimWindow
             Spec_Text_after_Load_or_Save = txtEquation.Text
             txtResult.Text = ""
             txtResultText_is_not_Empty = False
-            Current_Sim_Result = 0
+            Current_Sim_Result = sim_result_enum.Initial
             mnuSaveOutput.Enabled = False
             mnuPrintOutput.Enabled = False
             Rqmts_Spec_File_Name = ""
@@ -424,7 +419,7 @@ Friend Class frmSimWindow
                     txtEquation.LoadFile(openDialog.FileName, RichTextBoxStreamType.PlainText)
                     Spec_Text_after_Load_or_Save = txtEquation.Text : txtResult.Text = ""
                     txtResultText_is_not_Empty = False
-                    Current_Sim_Result = 0
+                    Current_Sim_Result = sim_result_enum.Initial
                     mnuSaveOutput.Enabled = False
                     mnuPrintOutput.Enabled = False
                     Rqmts_Spec_File_Name = openDialog.FileName
@@ -520,13 +515,11 @@ Err_Handler:
     End Sub
 
     Private Sub mnuWeb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWeb.Click
-        Dim Loc As String = "http://www.solver.example/"
-        Launch_Address(Loc)
+        Launch_Address("http://www.solver.example/")
     End Sub
 
     Private Sub mnuSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSupport.Click
-        Dim strURL As String = "mailto:support@solver.example?subject=Simple Solver Comments"
-        Launch_Address(strURL)
+        Launch_Address("mailto:support@solver.example?subject=Simple Solver Comments")
     End Sub
 
     Private Sub mnuOverview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOverview.Click
@@ -640,7 +633,7 @@ Err_Handler:
             Else
                 If Current_Sim_Result = 2 Then
                     Call cmdDoIt_Click(Me, Nothing)
-                ElseIf Current_Sim_Result = 1 Then
+                ElseIf Current_Sim_Result = sim_result_enum.View_IN_OUT Then
                     txtResult.Text = ""
                 End If
             End If
@@ -673,7 +666,7 @@ Err_Handler:
 
     Private Sub cmdDoIt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDoIt.Click
         ' Reset first so the new run decides afresh whether its result can be redrawn.
-        Current_Sim_Result = 0
+        Current_Sim_Result = sim_result_enum.Initial
 
         Sim_Go_After_Syn_Go = True
         Call Initialize_Globals_Rerun()
@@ -687,7 +680,7 @@ Err_Handler:
         If Not cmdDoIt.Enabled Then Exit Sub
 
         cmdDoIt.Enabled = False
-        cmdDoIt.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        cmdDoIt.BackColor = System.Drawing.Color.FromArgb(224, 224, 224)
         Application.DoEvents()
 
         mnuSaveOutput.Enabled = True
@@ -743,7 +736,7 @@ Err_Handler:
             input_spec.Waveform_print_mode = input_spec.Timing_Format
         ElseIf input_spec.Timing_Format >= 0 And input_spec.Timing_Format <= 3 Then
             input_spec.Waveform_print_mode = input_spec.Timing_Format
-            Option_ON(8 + input_spec.Waveform_print_mode) = True
+            Option_ON(WAVEFORM_0 + input_spec.Waveform_print_mode) = True
         Else
             input_spec.Waveform_print_mode = 3
         End If
@@ -755,7 +748,7 @@ Err_Handler:
 
         ' Only a run that plotted a circuit marks the result as redrawable (2). When a NETLIST is
         ' given and filtered, the result stays 0 and later option changes do not rerun it.
-        If Current_Sim_Result = 0 And Circuit_Plotted Then
+        If Current_Sim_Result = sim_result_enum.Initial And Circuit_Plotted Then
             If NETLIST_specified Then
                 If Not Filter_netlisted_ckts_SW Then Current_Sim_Result = 2
             Else
@@ -780,7 +773,7 @@ Err_Handler:
         txtResult.Focus()
 
         cmdDoIt.Enabled = True
-        cmdDoIt.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer))
+        cmdDoIt.BackColor = System.Drawing.Color.FromArgb(0, 255, 0)
         Exit Sub
 
 ' The handler shows whatever output came before the error and turns Go back on. If Go stayed
@@ -792,7 +785,7 @@ Err_Handler:
         End If
         txtResult.Text = sy_StrBuf_All.ToString
         cmdDoIt.Enabled = True
-        cmdDoIt.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer))
+        cmdDoIt.BackColor = System.Drawing.Color.FromArgb(0, 255, 0)
     End Sub
     ''' <summary>
     ''' Returns True when the user picks Cancel, or Yes and the save is cancelled or fails.

@@ -72,7 +72,7 @@ Friend Class frmSynWindow
         txtResult.Text = ""
         txtResultText_is_not_Empty = False
         ' Cleared before the controls are restored, so their CheckedChanged handlers redraw nothing.
-        Current_Syn_Result = 0
+        Current_Syn_Result = syn_result_enum.Initial
 
         ' Str_Config slots 42 to 48 hold this form's options in the layout of the Simulation
         ' block 32 to 38: input signals, timing format, last spec file, split position, Boolean
@@ -129,7 +129,7 @@ Friend Class frmSynWindow
                         txtEquation.LoadFile(FileName, RichTextBoxStreamType.PlainText)
                         Spec_Text_after_Load_or_Save = txtEquation.Text
                         txtResult.Text = "" : txtResultText_is_not_Empty = False
-                        Current_Syn_Result = 0
+                        Current_Syn_Result = syn_result_enum.Initial
                         mnuSaveOutput.Enabled = False
                         mnuPrintOutput.Enabled = False
                         Rqmts_Spec_File_Name = FileName
@@ -295,7 +295,7 @@ Friend Class frmSynWindow
             Spec_Text_after_Load_or_Save = txtEquation.Text
             txtResult.Text = ""
             txtResultText_is_not_Empty = False
-            Current_Syn_Result = 0
+            Current_Syn_Result = syn_result_enum.Initial
             mnuSaveOutput.Enabled = False
             mnuPrintOutput.Enabled = False
             Rqmts_Spec_File_Name = ""
@@ -319,7 +319,7 @@ Friend Class frmSynWindow
                     txtEquation.LoadFile(openDialog.FileName, RichTextBoxStreamType.PlainText)
                     Spec_Text_after_Load_or_Save = txtEquation.Text : txtResult.Text = ""
                     txtResultText_is_not_Empty = False
-                    Current_Syn_Result = 0
+                    Current_Syn_Result = syn_result_enum.Initial
                     mnuSaveOutput.Enabled = False
                     mnuPrintOutput.Enabled = False
                     Rqmts_Spec_File_Name = openDialog.FileName
@@ -457,13 +457,13 @@ Err_Handler:
     ''' (result 1) is redrawn, or cleared once Input Signals is off.
     ''' </summary>
     Private Sub Result_Redraw()
-        If Current_Syn_Result = 3 Then
+        If Current_Syn_Result = syn_result_enum.WAV_err Then
             If Spec_Text_after_DoIt = txtEquation.Text And Not Sim_Go_After_Syn_Go Then
                 Call cmdDoIt_ReRun()
             Else
                 Call cmdDoIt_Click(Me, Nothing)
             End If
-        ElseIf Current_Syn_Result = 1 Then
+        ElseIf Current_Syn_Result = syn_result_enum.View_IN_OUT Then
             If Option_Timing_Only Then
                 Call cmdDoIt_ReRun()
             Else
@@ -499,7 +499,7 @@ Err_Handler:
     Private Sub cmdDoIt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDoIt.Click
         ' A redraw during a run must not empty the solution queue under it.
         If Not cmdDoIt.Enabled Then Exit Sub
-        Current_Syn_Result = 0
+        Current_Syn_Result = syn_result_enum.Initial
         Sim_Go_After_Syn_Go = False
         Call Initialize_Globals_Rerun()
         Call cmdDoIt_ReRun()
@@ -558,7 +558,7 @@ Err_Handler:
             input_spec.Waveform_print_mode = input_spec.Timing_Format
         ElseIf input_spec.Timing_Format >= 0 And input_spec.Timing_Format <= 3 Then
             input_spec.Waveform_print_mode = input_spec.Timing_Format
-            Option_ON(8 + input_spec.Waveform_print_mode) = True
+            Option_ON(WAVEFORM_0 + input_spec.Waveform_print_mode) = True
         Else
             input_spec.Waveform_print_mode = 3
         End If
@@ -569,7 +569,7 @@ Err_Handler:
         Call QueryPerformanceCounter(QPC2)
 
         ' Found solutions stay in the queue, and option changes simulate them again.
-        If Current_Syn_Result = 0 And Circuit_solutions_count > 0 Then Current_Syn_Result = 3
+        If Current_Syn_Result = syn_result_enum.Initial And Circuit_solutions_count > 0 Then Current_Syn_Result = syn_result_enum.WAV_err
 
         If Test_SW Then
             If Not NETLIST_specified Then
