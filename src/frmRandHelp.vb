@@ -58,7 +58,7 @@ ExitL0:
         ' last page so the next job starts at the beginning.
         Static CurrentChar As Integer
         Dim printfont As New Font(txtHelp.Font.Name, txtHelp.Font.Size)
-        Dim catCount As Integer
+        Dim charsFitted As Integer
         Dim linesPerPage As Integer
         Dim linesFilled As Integer
         Dim leftEdge As Integer
@@ -75,30 +75,30 @@ ExitL0:
         End With
         ' PaperSize is given in portrait, so width and height are swapped for landscape.
         If PrintDocument1.DefaultPageSettings.Landscape = True Then
-            Dim pomoc As Integer
-            pomoc = Height
+            Dim temp As Integer
+            temp = Height
             Height = Width
-            Width = pomoc
+            Width = temp
         End If
         linesPerPage = Height / printfont.Height
 
-        Dim modrozmiar As New RectangleF(leftEdge, topEdge, Width, Height)
+        Dim printArea As New RectangleF(leftEdge, topEdge, Width, Height)
         Dim PrintFormat As New StringFormat(StringFormatFlags.LineLimit)
-        Dim modHTML As String = txtHelp.Text
+        Dim printText As String = txtHelp.Text
         ' This must pick the same text on every page, since CurrentChar indexes into it.
         If PrintDialog1.PrinterSettings.PrintRange = PrintRange.Selection And txtHelp.SelectionLength > 0 Then
-            modHTML = txtHelp.SelectedText
+            printText = txtHelp.SelectedText
         End If
-        ' With LineLimit, catCount counts only characters on lines that fit whole in the area. Mid
+        ' With LineLimit, charsFitted counts only characters on lines that fit whole in the area. Mid
         ' is 1-based, hence CurrentChar + 1.
-        e.Graphics.MeasureString(Mid(modHTML, CurrentChar + 1), printfont, New SizeF(Width, Height), PrintFormat, _
-                                    catCount, linesFilled)
-        e.Graphics.DrawString(Mid(modHTML, CurrentChar + 1), _
+        e.Graphics.MeasureString(Mid(printText, CurrentChar + 1), printfont, New SizeF(Width, Height), PrintFormat, _
+                                    charsFitted, linesFilled)
+        e.Graphics.DrawString(Mid(printText, CurrentChar + 1), _
                               printfont, Brushes.Black, _
-                              modrozmiar, PrintFormat)
+                              printArea, PrintFormat)
         printfont.Dispose() : PrintFormat.Dispose()
-        CurrentChar += catCount
-        If CurrentChar < modHTML.Length Then
+        CurrentChar += charsFitted
+        If CurrentChar < printText.Length Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False

@@ -41,7 +41,7 @@ L0:
     ''' Count of characters already printed, kept across PrintPage calls; reset to 0 after the last
     ''' page so the next job starts at the beginning.
     ''' </summary>
-    Dim m As Integer
+    Dim printedChars As Integer
     Friend Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim font As New Font(txtHelp.Font.Name, txtHelp.Font.Size)
         Dim chars As Integer
@@ -69,17 +69,17 @@ L0:
             Dim text As String = txtHelp.Text
             ' Only the selection is printed when it is the range picked in the print dialog.
             If PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.Selection And txtHelp.SelectionLength > 0 Then text = txtHelp.SelectedText
-            ' Mid is 1-based, hence m + 1; with LineLimit, chars counts only whole lines that fit,
-            ' e.g. 3000 of 5000 fit, so m becomes 3000 and the next page starts at character 3001.
-            e.Graphics.MeasureString(Mid(text, m + 1), font, New SizeF(width, height), strFrmt, chars, lines)
-            e.Graphics.DrawString(Mid(text, m + 1), font, Brushes.Black, printableRectangle, strFrmt)
+            ' Mid is 1-based, hence printedChars + 1; with LineLimit, chars counts only whole lines that fit,
+            ' e.g. 3000 of 5000 fit, so printedChars becomes 3000 and the next page starts at character 3001.
+            e.Graphics.MeasureString(Mid(text, printedChars + 1), font, New SizeF(width, height), strFrmt, chars, lines)
+            e.Graphics.DrawString(Mid(text, printedChars + 1), font, Brushes.Black, printableRectangle, strFrmt)
             font.Dispose() : strFrmt.Dispose()
-            m = m + chars
-            If m < text.Length Then
+            printedChars = printedChars + chars
+            If printedChars < text.Length Then
                 e.HasMorePages = True
             Else
                 e.HasMorePages = False
-                m = 0
+                printedChars = 0
             End If
         End With
     End Sub

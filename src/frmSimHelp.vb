@@ -85,7 +85,7 @@ L0:
         Dim linesPerPage As Integer
         Dim marginBoundsF As RectangleF
         Dim pageBreakIndex As Integer
-        Dim pagesPrintedSoFar As Integer
+        Dim linesFilled As Integer
         Dim temp As Integer
 
         ' PaperSize reports portrait dimensions, so height and width are swapped for landscape.
@@ -107,7 +107,7 @@ L0:
 
         ' LineLimit keeps partly fitting lines off the page, so numberOfChars counts only text
         ' that is fully drawn below.
-        e.Graphics.MeasureString(Mid(stringForPage, CHAR_Print + 1), printFont, New SizeF(printableWidth, printableHeight), pageFormat, numberOfChars, pagesPrintedSoFar)
+        e.Graphics.MeasureString(Mid(stringForPage, CHAR_Print + 1), printFont, New SizeF(printableWidth, printableHeight), pageFormat, numberOfChars, linesFilled)
 
 
         ' Print each page of the document.

@@ -33,7 +33,7 @@ Open_Error:
 
     Friend Sub mnuPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrint.Click
         ' Offers Selection in the dialog only when text is selected, and then picks it by default.
-        PrintDialog1.AllowSelection = CBool(txtHelp.SelectionLength > 0)
+        PrintDialog1.AllowSelection = (txtHelp.SelectionLength > 0)
 
         If txtHelp.SelectionLength > 0 Then _
             PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.Selection
@@ -50,7 +50,7 @@ Open_Error:
 
         Dim width As Integer
         Dim height As Integer
-        Dim N_Characters_on_a_page As Integer
+        Dim N_Lines_on_a_page As Integer
         Dim N_Fitted_Characters As Integer
         Dim Margin_Left As Integer
         Dim Margin_Top As Integer
@@ -64,7 +64,7 @@ Open_Error:
         '-------------
 
         With PrintDocument1.DefaultPageSettings
-            temp = .PaperSize.Height - .Margins.Top - .Margins.Bottom
+            height = .PaperSize.Height - .Margins.Top - .Margins.Bottom
             width = .PaperSize.Width - .Margins.Left - .Margins.Right
             Margin_Left = .Margins.Left
             Margin_Top = .Margins.Top
@@ -72,16 +72,16 @@ Open_Error:
 
         ' PaperSize is given upright, so landscape swaps the printable width and height.
         If PrintDocument1.DefaultPageSettings.Landscape = True Then
-            height = temp
-            temp = width
-            width = height
+            temp = height
+            height = width
+            width = temp
         End If
 
-        N_Characters_on_a_page = CInt(temp / PrintFont.Height)
+        N_Lines_on_a_page = CInt(height / PrintFont.Height)
 
         '-------------(from PrintWordWrap.vb in Visual Basic Samples)------------
 
-        PrintArea = New RectangleF(Margin_Left, Margin_Top, width, temp)
+        PrintArea = New RectangleF(Margin_Left, Margin_Top, width, height)
         ' LineLimit lays out only whole lines, so a line that would be cut off at the bottom moves
         ' to the next page.
         strformat = New StringFormat(StringFormatFlags.LineLimit)
@@ -93,7 +93,7 @@ Open_Error:
 
         ' Mid is 1-based, hence the +1. Counts the characters that fit on this page, e.g. 3000 a
         ' page for 7000 characters gives pages of 3000, 3000 and 1000.
-        e.Graphics.MeasureString(Mid(Text, N_Used_Characters + 1), PrintFont, New SizeF(width, temp), strformat, N_Fitted_Characters, N_Used_Lines)
+        e.Graphics.MeasureString(Mid(Text, N_Used_Characters + 1), PrintFont, New SizeF(width, height), strformat, N_Fitted_Characters, N_Used_Lines)
         e.Graphics.DrawString(Mid(Text, N_Used_Characters + 1), PrintFont, Brushes.Black, PrintArea, strformat)
         PrintFont.Dispose() : strformat.Dispose()
         N_Used_Characters = N_Used_Characters + N_Fitted_Characters
