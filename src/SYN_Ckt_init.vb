@@ -5,16 +5,16 @@ Module SYN_Ckt_init
         For part_ctr = 1 To Part_count_totl
             ' Parts with primitive 6 or 9, or part 52, count as inverting even when Inverts is
             ' False.
-            If Parts_list(part_ctr).Inverts Or Parts_list(part_ctr).Primitive = 6 Or Parts_list(part_ctr).Primitive = 9 Or Parts_list(part_ctr).Part = Part_type.calnelio_cp Then
+            If Parts_list(part_ctr).Inverts Or Parts_list(part_ctr).Primitive = Logic_Primitive_type.xor_gate Or Parts_list(part_ctr).Primitive = Logic_Primitive_type.xnor_gate Or Parts_list(part_ctr).Part = Part_type.calnelio_cp Then
                 inverting_part_found = True
             End If
         Next
         ' And binds tighter than Or here, so each continued line is a separate alternative.
         Single_input_Circuit_possible = Edge_trig_ff_totl_available And inverting_part_found _
             Or Part_count_totl = 0 _
-            Or Part_count_totl = Parts_List_Primitive_count(3, 0) _
+            Or Part_count_totl = Parts_List_Primitive_count(Logic_Primitive_type.inv_gate, 0) _
             Or Part_count_totl = 1 And inverting_part_found And Inverter_Part_count_hi_totl = 0 _
-            Or Output_vector_EdgeCount < 2 And Parts_List_Primitive_count(10, 0) = 1
+            Or Output_vector_EdgeCount < 2 And Parts_List_Primitive_count(calnelio_, 0) = 1
     End Sub
     ''' <summary>
     ''' Must run after Calculate_Single_input_Circuit_possible, because it reads that flag.

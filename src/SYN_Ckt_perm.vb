@@ -15,7 +15,7 @@ Module SYN_Ckt_perm
             If Combinational_Circuit Then
                 And_Or_Combinational_ckt = True
                 And_Or_Singleton = True
-            ElseIf OUT_Synchronous_SW And Parts_List_Primitive_count(10, 0) = 1 Then
+            ElseIf OUT_Synchronous_SW And Parts_List_Primitive_count(calnelio_, 0) = 1 Then
                 And_Or_Singleton = True
                 And_Or_Single_OUT_pin_FF_ckt = True
             Else
@@ -33,19 +33,19 @@ Module SYN_Ckt_perm
         If Not Edge_trig_ff_totl_available Then
             Dim Non_Output_Prims_count As Integer
             ' Parts with primitive 6 or 9 are left out of the count.
-            Non_Output_Prims_count = Part_count_totl - Parts_List_Primitive_count(6, 0) - Parts_List_Primitive_count(9, 0)
+            Non_Output_Prims_count = Part_count_totl - Parts_List_Primitive_count(Logic_Primitive_type.xor_gate, 0) - Parts_List_Primitive_count(Logic_Primitive_type.xnor_gate, 0)
             If 1 = Non_Output_Prims_count - Inverter_count_totl Then
                 Combinational_ckt_is_implied_by_PL = True
-            ElseIf Parts_List_Primitive_count(4, 0) > 0 Then 'NOR input circuit can not have 0 or 1 INVs and be Combinational
-                If Parts_List_Primitive_count(4, 0) = Non_Output_Prims_count Then
+            ElseIf Parts_List_Primitive_count(and_input, 0) > 0 Then 'NOR input circuit can not have 0 or 1 INVs and be Combinational
+                If Parts_List_Primitive_count(and_input, 0) = Non_Output_Prims_count Then
                     Combinational_ckt_is_implied_by_PL = True
-                ElseIf Parts_List_Primitive_count(4, 0) + 1 = Non_Output_Prims_count And (Inverter_count_totl = 1 Or Parts_List_Primitive_count(7, 0) = 1 Or Parts_List_Primitive_count(8, 0) = 1) Then
+                ElseIf Parts_List_Primitive_count(and_input, 0) + 1 = Non_Output_Prims_count And (Inverter_count_totl = 1 Or Parts_List_Primitive_count(Logic_Primitive_type.nand_gate, 0) = 1 Or Parts_List_Primitive_count(Logic_Primitive_type.nor_gate, 0) = 1) Then
                     Combinational_ckt_is_implied_by_PL = True
                 End If
-            ElseIf Parts_List_Primitive_count(5, 0) > 0 Then
-                If Parts_List_Primitive_count(5, 0) = Non_Output_Prims_count Then
+            ElseIf Parts_List_Primitive_count(or_input, 0) > 0 Then
+                If Parts_List_Primitive_count(or_input, 0) = Non_Output_Prims_count Then
                     Combinational_ckt_is_implied_by_PL = True
-                ElseIf Parts_List_Primitive_count(5, 0) + 1 = Non_Output_Prims_count And (Inverter_count_totl = 1 Or Parts_List_Primitive_count(7, 0) = 1 Or Parts_List_Primitive_count(8, 0) = 1) Then
+                ElseIf Parts_List_Primitive_count(or_input, 0) + 1 = Non_Output_Prims_count And (Inverter_count_totl = 1 Or Parts_List_Primitive_count(Logic_Primitive_type.nand_gate, 0) = 1 Or Parts_List_Primitive_count(Logic_Primitive_type.nor_gate, 0) = 1) Then
                     Combinational_ckt_is_implied_by_PL = True
                 End If
             ElseIf Inverter_count_totl = Non_Output_Prims_count Then

@@ -420,46 +420,46 @@ Module SYN_Init_1
         'Expander ckt is possible:
         'With an initial OR: if multiple of (AND and NAND) and/or (OR and NOR).
         'With an inital AND: if multiple of (OR and NOR).
-        If Parts_List_Primitive_count(4, 0) > 1 Then
+        If Parts_List_Primitive_count(and_input, 0) > 1 Then
             '1 would mean only 1 and input to expand.  This would not be expanding.
             'Don't turn on "and" if there is only one 'and' piece. e.g. 1 12ab plus only 1 and available.
             Expander_ckt_is_possible(4) = True
             Expander_ckt_is_possible(3) = True
         End If
         ' Entry 3 is set whenever any other entry is set.
-        If Parts_List_Primitive_count(4, 0) > 0 And Parts_List_Primitive_count(7, 0) > 0 Then
+        If Parts_List_Primitive_count(and_input, 0) > 0 And Parts_List_Primitive_count(Logic_Primitive_type.nand_gate, 0) > 0 Then
             Expander_ckt_is_possible(4) = True
             Expander_ckt_is_possible(7) = True
             Expander_ckt_is_possible(3) = True
         End If
         ' Two or more primitive 7 parts qualify only when an inverter is also available. The same
         ' holds for primitive 8 below.
-        If Parts_List_Primitive_count(7, 0) > 1 And Inverter_count_totl > 0 Then
+        If Parts_List_Primitive_count(Logic_Primitive_type.nand_gate, 0) > 1 And Inverter_count_totl > 0 Then
             Expander_ckt_is_possible(7) = True
             Expander_ckt_is_possible(3) = True
         End If
-        If Parts_List_Primitive_count(5, 0) > 1 Then
+        If Parts_List_Primitive_count(or_input, 0) > 1 Then
             Expander_ckt_is_possible(5) = True
             Expander_ckt_is_possible(3) = True
         End If
-        If Parts_List_Primitive_count(5, 0) > 0 And Parts_List_Primitive_count(8, 0) > 0 Then
+        If Parts_List_Primitive_count(or_input, 0) > 0 And Parts_List_Primitive_count(Logic_Primitive_type.nor_gate, 0) > 0 Then
             Expander_ckt_is_possible(5) = True
             Expander_ckt_is_possible(8) = True
             Expander_ckt_is_possible(3) = True
         End If
-        If Parts_List_Primitive_count(8, 0) > 1 And Inverter_count_totl > 0 Then
+        If Parts_List_Primitive_count(Logic_Primitive_type.nor_gate, 0) > 1 And Inverter_count_totl > 0 Then
             Expander_ckt_is_possible(8) = True
             Expander_ckt_is_possible(3) = True
         End If
         ' Primitives 6 and 9 qualify with two or three of one and none of the other, or exactly
         ' one of each. Any other mix, such as 2 and 1 or 4 and 0, enables neither.
-        If Parts_List_Primitive_count(6, 0) >= 2 And Parts_List_Primitive_count(6, 0) <= 3 And Parts_List_Primitive_count(9, 0) = 0 Then
+        If Parts_List_Primitive_count(Logic_Primitive_type.xor_gate, 0) >= 2 And Parts_List_Primitive_count(Logic_Primitive_type.xor_gate, 0) <= 3 And Parts_List_Primitive_count(Logic_Primitive_type.xnor_gate, 0) = 0 Then
             Expander_ckt_is_possible(6) = True
             Expander_ckt_is_possible(3) = True
-        ElseIf Parts_List_Primitive_count(6, 0) = 0 And Parts_List_Primitive_count(9, 0) >= 2 And Parts_List_Primitive_count(9, 0) <= 3 Then
+        ElseIf Parts_List_Primitive_count(Logic_Primitive_type.xor_gate, 0) = 0 And Parts_List_Primitive_count(Logic_Primitive_type.xnor_gate, 0) >= 2 And Parts_List_Primitive_count(Logic_Primitive_type.xnor_gate, 0) <= 3 Then
             Expander_ckt_is_possible(9) = True
             Expander_ckt_is_possible(3) = True
-        ElseIf Parts_List_Primitive_count(6, 0) = 1 And Parts_List_Primitive_count(9, 0) = 1 Then
+        ElseIf Parts_List_Primitive_count(Logic_Primitive_type.xor_gate, 0) = 1 And Parts_List_Primitive_count(Logic_Primitive_type.xnor_gate, 0) = 1 Then
             Expander_ckt_is_possible(6) = True
             Expander_ckt_is_possible(9) = True
             Expander_ckt_is_possible(3) = True

@@ -42,7 +42,7 @@ Module SYN_Pts_lmt
         ' Every CALNELIO whose input count (2 to 4) has FF_sync_SW set gives up one sink.
         For loop_size = 2 To 4
             If FF_sync_SW(loop_size) = True Then
-                calnelio_snk_count_correction = calnelio_snk_count_correction + Parts_List_Primitive_count(10, loop_size)
+                calnelio_snk_count_correction = calnelio_snk_count_correction + Parts_List_Primitive_count(calnelio_, loop_size)
             End If
         Next
         ' One more sink is lost when the output is synchronous but the smallest CALNELIO size is not
@@ -64,7 +64,7 @@ Module SYN_Pts_lmt
         For loop_size = 2 To 4
             ' A CALNELIO with n inputs gives n sinks. Example: two 3-input DFFs and one 2-input CALNELIO
             ' give 3*2 + 2 = 8.
-            calnelio_sink_count = calnelio_sink_count + (loop_size * Parts_List_Primitive_count(10, loop_size))
+            calnelio_sink_count = calnelio_sink_count + (loop_size * Parts_List_Primitive_count(calnelio_, loop_size))
         Next
 
         ' The synced inputs found by calnelio_snk_count_correction cannot take AND or OR outputs.
@@ -82,9 +82,9 @@ Module SYN_Pts_lmt
             ' Each OR gate counts at most Or_inputs_needed_Max inputs. Example: with a max of 2,
             ' one 3-input and one 2-input OR give 2 + 2 = 4.
             If loop_size <= Or_inputs_needed_Max Then
-                or_sink_count = or_sink_count + (loop_size * Parts_List_Primitive_count(5, loop_size))
+                or_sink_count = or_sink_count + (loop_size * Parts_List_Primitive_count(or_input, loop_size))
             Else
-                or_sink_count = or_sink_count + (Or_inputs_needed_Max * Parts_List_Primitive_count(5, loop_size))
+                or_sink_count = or_sink_count + (Or_inputs_needed_Max * Parts_List_Primitive_count(or_input, loop_size))
             End If
         Next
 
@@ -134,9 +134,9 @@ Module SYN_Pts_lmt
             '**       not counting the _OUT_CALNELIO because it can not feed back into the and_or gates.
             '****************************************************************************************
 
-            If And_Inputs_needed_Max < 2 And Parts_List_Primitive_count(4, 0) > 0 Then Return True
+            If And_Inputs_needed_Max < 2 And Parts_List_Primitive_count(and_input, 0) > 0 Then Return True
             ' With fewer than two AND-term variables, any OR gate is rejected.
-            If And_term_variable_count < 2 And Parts_List_Primitive_count(5, 0) > 0 Then Return True
+            If And_term_variable_count < 2 And Parts_List_Primitive_count(or_input, 0) > 0 Then Return True
 
             ' Each full-capacity AND output needs a sink, taken from the OR inputs, the CALNELIO
             ' inputs, or one more. Example: OR sinks 1 and CALNELIO sinks 1 allow 3 gates; a 4th is
@@ -167,14 +167,14 @@ Module SYN_Pts_lmt
 
             ' With no OR gates this stays 2. Otherwise the loop lowers it from 999 to the smallest
             ' OR input count.
-            If Parts_List_Primitive_count(5, 0) = 0 Then Or_input_max_needed_caused_by_this_inv = 2
+            If Parts_List_Primitive_count(or_input, 0) = 0 Then Or_input_max_needed_caused_by_this_inv = 2
 
             ' Both sums start at zero, as Visual Basic sets for locals.
             For J = 1 To Part_count_totl
-                If Parts_list(J).Primitive = 4 Then
+                If Parts_list(J).Primitive = and_input Then
                     and_input_sum = and_input_sum + Parts_list(J).Input_count
                     If Parts_list(J).Input_count > and_input_count_max Then and_input_count_max = Parts_list(J).Input_count
-                ElseIf Parts_list(J).Primitive = 5 Then
+                ElseIf Parts_list(J).Primitive = or_input Then
                     or_input_sum = or_input_sum + Parts_list(J).Input_count
                     If Parts_list(J).Input_count < Or_input_max_needed_caused_by_this_inv Then Or_input_max_needed_caused_by_this_inv = Parts_list(J).Input_count
                 End If
@@ -182,13 +182,13 @@ Module SYN_Pts_lmt
 
             ' This equals the total OR inputs minus the OR gate count plus one. Example: two
             ' 3-input ORs give 6 - 2 + 1 = 5. With no OR gates it is 1.
-            CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources = or_input_sum - Parts_List_Primitive_count(5, 0) + 1
+            CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources = or_input_sum - Parts_List_Primitive_count(or_input, 0) + 1
 
             If Full_capacity_AND_gate_count > Smaller_of(CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources, Or_inputs_needed_Max) Then
                 Return True
-            ElseIf Full_capacity_AND_gate_count = Smaller_of(CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources, Or_inputs_needed_Max) And Parts_List_Primitive_count(4, 0) > Full_capacity_AND_gate_count Then
+            ElseIf Full_capacity_AND_gate_count = Smaller_of(CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources, Or_inputs_needed_Max) And Parts_List_Primitive_count(and_input, 0) > Full_capacity_AND_gate_count Then
                 Return True
-            ElseIf and_input_sum - Parts_List_Primitive_count(4, 0) + CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources > (And_term_variable_count + and_input_count_max - 2) * CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources Then
+            ElseIf and_input_sum - Parts_List_Primitive_count(and_input, 0) + CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources > (And_term_variable_count + and_input_count_max - 2) * CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources Then
                 Return True
             ElseIf CALNELIO_input_count_min_needed_for_sinks_by_calnelio_sources > Or_inputs_needed_Max + (Or_input_max_needed_caused_by_this_inv - 2) Then
                 Return True
@@ -212,10 +212,10 @@ Module SYN_Pts_lmt
         Else
             ' Otherwise the count is non-clock stimuli plus every non-inverter part, less the
             ' output sync correction.
-            input_count_min = Xstim_count_wo_clks + Part_count_totl - Parts_List_Primitive_count(3, 0) - Out_ded_OUT_sync_correction
+            input_count_min = Xstim_count_wo_clks + Part_count_totl - Parts_List_Primitive_count(Logic_Primitive_type.inv_gate, 0) - Out_ded_OUT_sync_correction
         End If
         ' Sinks exclude one per inverter and the synced CALNELIO inputs.
-        sink_count_max = Snk_count_totl - Parts_List_Primitive_count(3, 0) - calnelio_snk_count_correction()
+        sink_count_max = Snk_count_totl - Parts_List_Primitive_count(Logic_Primitive_type.inv_gate, 0) - calnelio_snk_count_correction()
 
         ' Inverters_needed_totl is left at the smaller of the two values as a side effect.
         If input_count_min < sink_count_max Then

@@ -73,7 +73,7 @@ Module SYN_Pts_ok
         If And_Or_Combinational_ckt And Xstim_count <= 10 Then
             ' The input-count tests run only when spec.and_input_count is given. The OR test is
             ' inside the same AndAlso.
-            If spec.and_input_count >= 0 AndAlso ((spec.and_input_count < 2 And Parts_List_Primitive_count(4, 0) > 0) Or (spec.or_input_count < 2 And Parts_List_Primitive_count(5, 0) > 0)) Then Return False
+            If spec.and_input_count >= 0 AndAlso ((spec.and_input_count < 2 And Parts_List_Primitive_count(and_input, 0) > 0) Or (spec.or_input_count < 2 And Parts_List_Primitive_count(or_input, 0) > 0)) Then Return False
         End If
 
         '****************************************************************************************
@@ -91,7 +91,7 @@ Module SYN_Pts_ok
             ' Rejected cases are more than one full AND gate when the OR limit is below 2, more
             ' full AND gates than the OR limit, and more than one full AND gate with no OR gates.
             ' A negative OR limit turns off the first two.
-            If (Full_capacity_AND_gate_count > 1 And spec.or_input_count < 2 And spec.or_input_count >= 0) Or (Full_capacity_AND_gate_count > spec.or_input_count And spec.or_input_count >= 0) Or (Full_capacity_AND_gate_count > 1 And Parts_List_Primitive_count(5, 0) = 0) Then Return False
+            If (Full_capacity_AND_gate_count > 1 And spec.or_input_count < 2 And spec.or_input_count >= 0) Or (Full_capacity_AND_gate_count > spec.or_input_count And spec.or_input_count >= 0) Or (Full_capacity_AND_gate_count > 1 And Parts_List_Primitive_count(or_input, 0) = 0) Then Return False
 
             ' At most one full-capacity OR gate is allowed.
             If Full_capacity_OR_gate_count > 1 Then Return False
@@ -148,7 +148,7 @@ Module SYN_Pts_ok
         '****************************************************************************************
 
         If Combinational_ckt_must_have_unique_netlist_numbers = True Then
-            If Combinational_ckt_with_all_xor_xnor_inv = True And Parts_List_Primitive_count(3, 0) >= 2 Then Return False
+            If Combinational_ckt_with_all_xor_xnor_inv = True And Parts_List_Primitive_count(Logic_Primitive_type.inv_gate, 0) >= 2 Then Return False
             Snk_0_1_x_count = 0
             For J = 1 To Snk_count_totl
                 ' This counts sinks whose SSL_base_list(J, 1) is 1, 2 or 3.
@@ -181,7 +181,7 @@ Try_again_if_OUT_sync_on_OK:
 
         If (OUT_Synchronous_SW) Then
             ' A synchronous output needs at least one CALNELIO with calnelio_ic_min inputs.
-            If Parts_List_Primitive_count(10, calnelio_ic_min) = 0 Then Return False
+            If Parts_List_Primitive_count(calnelio_, calnelio_ic_min) = 0 Then Return False
         End If
 
         ' Too_many_inverters also sets Inverters_needed_totl for later use.
@@ -220,7 +220,7 @@ Try_again_if_OUT_sync_on_OK:
                 For J = 1 To Solution_part_count_Q(K)
 
                     ' Inverters are skipped when matching.
-                    If Solution_part_list_Q(K, J).Primitive <> 3 Then
+                    If Solution_part_list_Q(K, J).Primitive <> Logic_Primitive_type.inv_gate Then
                         ' Each solution part needs its own untagged list part of the same
                         ' primitive with at least as many inputs. The first fit is taken.
                         tag_OK = False
@@ -249,12 +249,12 @@ Try_again_if_OUT_sync_on_OK:
 
                     For J = 1 To Solution_part_count_Q(K)
                         ' Inverter inputs count only in SIMPLE mode.
-                        If Solution_SIMPLE_SW = True Or Solution_part_list_Q(K, J).Primitive <> 3 Then
+                        If Solution_SIMPLE_SW = True Or Solution_part_list_Q(K, J).Primitive <> Logic_Primitive_type.inv_gate Then
                             half_CALNELIO_sink_count = half_CALNELIO_sink_count + Solution_part_list_Q(K, J).Input_count
                         End If
                     Next
                     For J = 1 To Part_count_totl
-                        If Solution_SIMPLE_SW = True Or Parts_list(J).Primitive <> 3 Then
+                        If Solution_SIMPLE_SW = True Or Parts_list(J).Primitive <> Logic_Primitive_type.inv_gate Then
                             input_available_count = input_available_count + Parts_list(J).Input_count
                         End If
                     Next
@@ -348,7 +348,7 @@ Try_again_if_OUT_sync_on_OK:
 
         ' CALNELIO outputs add AND-term variables. Example: 3 non-clock stimuli, 2 DFFs, correction 1
         ' give 4.
-        And_term_variable_count = Xstim_count_wo_clks + Parts_List_Primitive_count(10, 0) - Out_ded_OUT_sync_correction
+        And_term_variable_count = Xstim_count_wo_clks + Parts_List_Primitive_count(calnelio_, 0) - Out_ded_OUT_sync_correction
 
         And_Inputs_needed_Max = And_term_variable_count
 
@@ -359,7 +359,7 @@ Try_again_if_OUT_sync_on_OK:
         Full_capacity_AND_gate_count = 0
         ' Full-capacity AND gates are those with at least And_Inputs_needed_Max inputs, up to 10.
         For I = Math.Max(1, And_Inputs_needed_Max) To 10
-            Full_capacity_AND_gate_count = Full_capacity_AND_gate_count + Parts_List_Primitive_count(4, I)
+            Full_capacity_AND_gate_count = Full_capacity_AND_gate_count + Parts_List_Primitive_count(and_input, I)
         Next
 
         ' With 0 or 1 variables, the OR need depends only on the output sync correction.
@@ -369,16 +369,16 @@ Try_again_if_OUT_sync_on_OK:
             Else
                 Or_inputs_needed_Max = 2
             End If
-        ElseIf Parts_List_Primitive_count(4, 0) = 0 Then
+        ElseIf Parts_List_Primitive_count(and_input, 0) = 0 Then
             Or_inputs_needed_Max = And_term_variable_count
 
-        ElseIf And_Or_Singleton = True And Parts_List_Primitive_count(4, 0) < BIT_ARRAY(And_term_variable_count - 1) Then
+        ElseIf And_Or_Singleton = True And Parts_List_Primitive_count(and_input, 0) < BIT_ARRAY(And_term_variable_count - 1) Then
 
-            If Parts_List_Primitive_count(4, 0) = 1 Then
+            If Parts_List_Primitive_count(and_input, 0) = 1 Then
                 Raw_Or_inputs_needed_Max = And_term_variable_count - 2
             Else
                 ' This uses integer division.
-                num_AND_gate_count = BIT_ARRAY((And_term_variable_count - 1)) \ Parts_List_Primitive_count(4, 0)     'this tests the max depth with 0 or_inputs_needed() which can allow all vars in maxterm coverage
+                num_AND_gate_count = BIT_ARRAY((And_term_variable_count - 1)) \ Parts_List_Primitive_count(and_input, 0)     'this tests the max depth with 0 or_inputs_needed() which can allow all vars in maxterm coverage
                 For J = 0 To 500
                     ' J is the number of halvings before zero. Example: 5 becomes 2, then 1, then
                     ' 0, giving 2. Both 0 and 1 give 0.
@@ -390,7 +390,7 @@ Try_again_if_OUT_sync_on_OK:
                 Next
             End If
             ' Example: 2 AND gates and a raw value of 2 give 4.
-            Or_inputs_needed_Max = Parts_List_Primitive_count(4, 0) + Raw_Or_inputs_needed_Max
+            Or_inputs_needed_Max = Parts_List_Primitive_count(and_input, 0) + Raw_Or_inputs_needed_Max
         Else
             Or_inputs_needed_Max = BIT_ARRAY((And_term_variable_count - 1))
         End If
@@ -400,7 +400,7 @@ Try_again_if_OUT_sync_on_OK:
 
         Full_capacity_OR_gate_count = 0
         For I = Or_inputs_needed_Max To 10
-            Full_capacity_OR_gate_count = Full_capacity_OR_gate_count + Parts_List_Primitive_count(5, I)
+            Full_capacity_OR_gate_count = Full_capacity_OR_gate_count + Parts_List_Primitive_count(or_input, I)
         Next
 
         Snk_count_totl_minus_1 = Snk_count_totl - 1
@@ -409,10 +409,10 @@ Try_again_if_OUT_sync_on_OK:
         ' Every stimulus and every part counts as an active source.
         Src_count_active = Xstim_count + Part_count_totl
 
-        Inverter_count_totl = Parts_List_Primitive_count(3, 0)
+        Inverter_count_totl = Parts_List_Primitive_count(Logic_Primitive_type.inv_gate, 0)
         SSL_Src_count_max = 2 * (Xstim_count + Part_count_totl - Inverter_count_totl) + 4
 
-        Sequential_Circuit_with_DFFs = Sequential_Circuit And Parts_List_Primitive_count(10, 0) > 0
+        Sequential_Circuit_with_DFFs = Sequential_Circuit And Parts_List_Primitive_count(calnelio_, 0) > 0
 
         Exit Sub
 

@@ -68,12 +68,12 @@ Module SYN_Pts_task
             And_Or_SW = True
             For I = 1 To Part_count_totl
                 ' Only primitives 3, 4, 5 and 10 keep And_Or_SW on.
-                If Parts_list(I).Primitive <> 4 And Parts_list(I).Primitive <> 5 And Parts_list(I).Primitive <> 3 And Parts_list(I).Primitive <> 10 Then
+                If Parts_list(I).Primitive <> and_input And Parts_list(I).Primitive <> or_input And Parts_list(I).Primitive <> Logic_Primitive_type.inv_gate And Parts_list(I).Primitive <> calnelio Then
                     And_Or_SW = False
                 End If
             Next
 
-            And_Or_SW = (SYN_Doc_mn.Option_ON(0) = False) And (Gate_Latches_allowed_SW = False) And (And_Or_SW = True)
+            And_Or_SW = (SYN_Doc_mn.Option_ON(SYN_Doc_mn.NO_AND_OR_O) = False) And (Gate_Latches_allowed_SW = False) And (And_Or_SW = True)
             Set_state_of_And_Or_ckt_flags()  'combinational_ckt
             ' This depends on the flags set by Set_state_of_And_Or_ckt_flags just above.
             BEQ_And_Or_Combinational_ckt = And_Or_Combinational_ckt And Xstim_count <= 10

@@ -127,7 +127,7 @@ Module SYN_Put_fn
         Dim i As Integer
         Dim NLst_Initial As Boolean
 
-        If (spec.app = apptool.SYN And Current_Syn_Result <> 3) Or spec.app = apptool.SIM Then
+        If (spec.app = apptool.SYN And Current_Syn_Result <> syn_result_enum.WAV_err) Or spec.app = apptool.SIM Then
             sy_put_mgr(" " & Initial_part_name_count_totl)
             sy_put_mgr(" part type" & s_null(Initial_part_name_count_totl) & " - ")
 
@@ -149,7 +149,7 @@ Module SYN_Put_fn
         Perm_number(Netlist_number_inx) = Netlist_number(0, Netlist_Section_count)
         '' now restore netlist number from 0
 
-        If (spec.app = apptool.SYN And Current_Syn_Result <> 3) Or spec.app = apptool.SIM Then
+        If (spec.app = apptool.SYN And Current_Syn_Result <> syn_result_enum.WAV_err) Or spec.app = apptool.SIM Then
             '' Print Netlist
             sy_put_mgr(" ")
             Call Print_circuit_netlist(True, False)

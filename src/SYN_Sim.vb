@@ -507,7 +507,7 @@ Module SYN_Sim
         Dim k As Integer ' Used as Clock-counter loop-control
         ' Each k is one start pattern for the edge-triggered flip-flops, read bit by bit through
         ' simulateLoop_count.
-        For k = 0 To BIT_ARRAY(Parts_List_Primitive_count(10, 0)) - 1
+        For k = 0 To BIT_ARRAY(Parts_List_Primitive_count(calnelio_, 0)) - 1
             simulateLoop_count = k
             Circuit_works = True
             Circuit_Oscillates = False

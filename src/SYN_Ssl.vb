@@ -128,27 +128,27 @@ Module SYN_Ssl
 						Complement_only = True
 					End If
 				End If
-				If i_snk <= SYN_Globals_h.Inverter_count_totl And SYN_Globals_h.Source(i_src).Primitive = 3 Then GoTo Skip_primitive
+				If i_snk <= SYN_Globals_h.Inverter_count_totl And SYN_Globals_h.Source(i_src).Primitive = SYN_e_h.Logic_Primitive_type.inv_gate Then GoTo Skip_primitive
 				' Avoid defeating calnelio's by connecting data to clock.
-				If SYN_Globals_h.Source(i_src).Signal_type = 1 And SYN_Vis_glob.Input_pin(i_snk).Pin_name <> 2 Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
+				If SYN_Globals_h.Source(i_src).Signal_type = SYN_e_h.Signal_type_type.clk And SYN_Vis_glob.Input_pin(i_snk).Pin_name <> 2 Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
 				If SYN_Vis_glob.Input_pin(i_snk).Pin_name = 2 Then
 					' A synchronous flip-flop of this input count takes only signal type 1 sources
 					' on Pin_name 2.
-					If SYN_Globals_h.FF_sync_SW(SYN_Vis_glob.Input_pin(i_snk).Input_count) = True And SYN_Globals_h.Source(i_src).Signal_type <> 1 Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
+					If SYN_Globals_h.FF_sync_SW(SYN_Vis_glob.Input_pin(i_snk).Input_count) = True And SYN_Globals_h.Source(i_src).Signal_type <> SYN_e_h.Signal_type_type.clk Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
 					If SYN_Globals_h.OUT_Synchronous_SW = True Then
 						If SYN_Vis_glob.Input_pin(i_snk).Input_count = SYN_Globals_h.calnelio_ic_min Then
-							If SYN_Globals_h.Parts_List_Primitive_count(10, SYN_Globals_h.calnelio_ic_min) = 1 Then
-								If SYN_Globals_h.Source(i_src).Signal_type <> 1 Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
+							If SYN_Globals_h.Parts_List_Primitive_count(SYN_Vis_glob.calnelio_, SYN_Globals_h.calnelio_ic_min) = 1 Then
+								If SYN_Globals_h.Source(i_src).Signal_type <> SYN_e_h.Signal_type_type.clk Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
 								If SYN_Globals_h.Xstim_qualifies_as_calnelio_Output_clk(i_src) = False Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
 							End If
 						End If
 					End If
-					If SYN_Globals_h.Source(i_src).Signal_type = 2 Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
+					If SYN_Globals_h.Source(i_src).Signal_type = SYN_e_h.Signal_type_type.Data Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
 				End If 'pin_name = 2
 				
 				If SYN_Globals_h.OUT_Synchronous_SW = True Then
-					If SYN_Globals_h.Parts_List_Primitive_count(10, SYN_Globals_h.calnelio_ic_min) = 1 Then
-						If SYN_Vis_glob.Input_pin(i_snk).Primitive = 10 And SYN_Vis_glob.Input_pin(i_snk).Input_count = SYN_Globals_h.calnelio_ic_min Then
+					If SYN_Globals_h.Parts_List_Primitive_count(SYN_Vis_glob.calnelio_, SYN_Globals_h.calnelio_ic_min) = 1 Then
+						If SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_Vis_glob.calnelio And SYN_Vis_glob.Input_pin(i_snk).Input_count = SYN_Globals_h.calnelio_ic_min Then
 							' Dont place OUT calnelio in any src more than once for 1p/1o calnelio ckt.
 							If SYN_Vis_glob.Input_pin(i_snk).Position > 2 Then GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
 						End If
@@ -157,7 +157,7 @@ Module SYN_Ssl
 				If i_snk <> SYN_Globals_h.Snk_count_totl Then 'snk not an output pin
 					If SYN_Globals_h.OUT_Dedicated_SW = True Then
 						If SYN_Globals_h.OUT_Synchronous_SW = True Then
-							If SYN_Globals_h.Parts_List_Primitive_count(10, SYN_Globals_h.calnelio_ic_min) = 1 Then
+							If SYN_Globals_h.Parts_List_Primitive_count(SYN_Vis_glob.calnelio_, SYN_Globals_h.calnelio_ic_min) = 1 Then
 								If i_src = SYN_Globals_h.Last_Out_Sync_calnelio_Output_number Then
 									'Dont place a Snk calnelio into OUT calnelio data input for 1p/1o ckt.
 									GoTo Skip_Exclude_calnelio_adj_to_calnelio_nxt_SW1
@@ -176,7 +176,7 @@ Module SYN_Ssl
 					' A synchronous output pin accepts only outputs of flip-flops with calnelio_ic_min
 					' inputs.
 					If SYN_Globals_h.OUT_Synchronous_SW = True Then
-						If (SYN_Globals_h.Source(i_src).Primitive <> 10 Or SYN_Globals_h.Source(i_src).Input_count <> SYN_Globals_h.calnelio_ic_min) Then
+						If (SYN_Globals_h.Source(i_src).Primitive <> SYN_Vis_glob.calnelio Or SYN_Globals_h.Source(i_src).Input_count <> SYN_Globals_h.calnelio_ic_min) Then
 							GoTo Skip_primitive
 						End If
 					End If
@@ -186,11 +186,11 @@ Module SYN_Ssl
 				' (5). AND-into-AND is allowed only below the input limit and from a source index
 				' not above the sink's own output.
 				If SYN_Globals_h.And_Or_ALL_ckt = True Then
-					If SYN_Vis_glob.Input_pin(i_snk).Primitive = 3 Then
-						If SYN_Globals_h.Source(i_src).Primitive <> 4 And SYN_Globals_h.Source(i_src).Primitive <> 5 Then GoTo And_or_OK
+					If SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_e_h.Logic_Primitive_type.inv_gate Then
+						If SYN_Globals_h.Source(i_src).Primitive <> SYN_Vis_glob.and_input And SYN_Globals_h.Source(i_src).Primitive <> SYN_Vis_glob.or_input Then GoTo And_or_OK
 						GoTo Skip_primitive
-					ElseIf SYN_Vis_glob.Input_pin(i_snk).Primitive = 4 Then 
-						If SYN_Globals_h.Source(i_src).Primitive = 4 Then
+					ElseIf SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_Vis_glob.and_input Then 
+						If SYN_Globals_h.Source(i_src).Primitive = SYN_Vis_glob.and_input Then
 							If SYN_Vis_glob.Input_pin(i_snk).Input_count >= SYN_Globals_h.And_Inputs_needed_Max Or SYN_Globals_h.Source(i_src).Input_count >= SYN_Globals_h.And_Inputs_needed_Max Then GoTo Skip_primitive
 							If i_src > SYN_Vis_glob.Input_pin(i_snk).Output_number Then GoTo Skip_primitive
 						End If
@@ -199,10 +199,10 @@ Module SYN_Ssl
 						If SYN_Vis_glob.Input_pin(i_snk).Input_count - SYN_Vis_glob.Input_pin(i_snk).Position >= SYN_Globals_h.And_Inputs_needed_Max Then
 							GoTo Skip_primitive
 						End If
-						If SYN_Globals_h.Source(i_src).Primitive <> 5 Then GoTo And_or_OK
+						If SYN_Globals_h.Source(i_src).Primitive <> SYN_Vis_glob.or_input Then GoTo And_or_OK
 						GoTo Skip_primitive
-					ElseIf SYN_Vis_glob.Input_pin(i_snk).Primitive = 5 Then 
-						If SYN_Globals_h.Source(i_src).Primitive = 5 Then
+					ElseIf SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_Vis_glob.or_input Then 
+						If SYN_Globals_h.Source(i_src).Primitive = SYN_Vis_glob.or_input Then
 							If SYN_Vis_glob.Input_pin(i_snk).Input_count >= SYN_Globals_h.Or_inputs_needed_Max Or SYN_Globals_h.Source(i_src).Input_count >= SYN_Globals_h.Or_inputs_needed_Max Then GoTo Skip_primitive
 							If i_src > SYN_Vis_glob.Input_pin(i_snk).Output_number Then GoTo Skip_primitive
 						End If
@@ -218,15 +218,15 @@ And_or_OK:
 				If SYN_Globals_h.And_Or_Single_OUT_pin_FF_ckt = True Then
 					' Flip-flop outputs reach lone OR gates, or AND gates when no OR parts exist,
 					' only as complements.
-					If (SYN_Vis_glob.Input_pin(i_snk).Primitive = 5 Or (SYN_Vis_glob.Input_pin(i_snk).Primitive = 4 And SYN_Globals_h.Parts_List_Primitive_count(5, 0) = 0)) Then
-						If SYN_Globals_h.Source(i_src).Primitive = 10 Then
+					If (SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_Vis_glob.or_input Or (SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_Vis_glob.and_input And SYN_Globals_h.Parts_List_Primitive_count(SYN_Vis_glob.or_input, 0) = 0)) Then
+						If SYN_Globals_h.Source(i_src).Primitive = SYN_Vis_glob.calnelio Then
 							Complement_only = True
 						End If
 					End If
 				End If
 				
 				If SYN_Vis_glob.Input_pin(i_snk).Logic_class <> SYN_Vis_glob.Combinational_logic_class Then GoTo Skip_LC_primitive
-				If (SYN_Vis_glob.Input_pin(i_snk).Position > 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = SYN_Vis_glob.permute_) Or (SYN_Vis_glob.Input_pin(i_snk).Input_count = 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = SYN_Vis_glob.permute_) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.Combinational_ckt_must_have_unique_netlist_numbers) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.And_Or_Singleton And (SYN_Vis_glob.Input_pin(i_snk).Primitive = 5 Or (SYN_Vis_glob.Input_pin(i_snk).Primitive = 4 And SYN_Globals_h.Parts_List_Primitive_count(5, 0) = 0))) Then
+				If (SYN_Vis_glob.Input_pin(i_snk).Position > 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = SYN_Vis_glob.permute_) Or (SYN_Vis_glob.Input_pin(i_snk).Input_count = 1 And SYN_Vis_glob.Input_pin(i_snk).Permute_mode = SYN_Vis_glob.permute_) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.Combinational_ckt_must_have_unique_netlist_numbers) Or (SYN_Vis_glob.Input_pin(i_snk).Duplicate_part > 0 And SYN_Globals_h.And_Or_Singleton And (SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_Vis_glob.or_input Or (SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_Vis_glob.and_input And SYN_Globals_h.Parts_List_Primitive_count(SYN_Vis_glob.or_input, 0) = 0))) Then
 					' Sources must exceed the previous sink's first sort entry, so symmetric pins
 					' take ascending sources.
 					If i_src <= SYN_Globals_h.SSL_sort_list(i_snk - 1, 1) Then GoTo Skip_primitive
@@ -234,7 +234,7 @@ And_or_OK:
 Skip_LC_primitive: 
 				If Complement_only = True Then GoTo Skip_Add_to_SSL
 				
-				If SYN_Globals_h.Source(i_src).Primitive = 3 And SYN_Globals_h.NETLIST_specified = False Then GoTo Skip_Add_to_SSL
+				If SYN_Globals_h.Source(i_src).Primitive = SYN_e_h.Logic_Primitive_type.inv_gate And SYN_Globals_h.NETLIST_specified = False Then GoTo Skip_Add_to_SSL
 				' The output pin never takes a raw stimulus directly.
 				If i_snk = SYN_Globals_h.Snk_count_totl And i_src <= SYN_Globals_h.xstimLast Then GoTo Skip_Add_to_SSL
 				SYN_Globals_h.SSL_base_list(i_snk, i_base) = i_src 'add source to ssl base list
@@ -257,12 +257,12 @@ Skip_Add_to_SSL:
 				' Complements are offered only without a netlist, only for non-type-1 sources, and
 				' only when inverter parts exist.
 				If SYN_Globals_h.NETLIST_specified = True Then GoTo Skip_COMPL_ip_list
-				If SYN_Globals_h.Source(i_src).Signal_type <> 1 Then
+				If SYN_Globals_h.Source(i_src).Signal_type <> SYN_e_h.Signal_type_type.clk Then
 					If SYN_Globals_h.Inverter_count_totl <> 0 Then
-						If SYN_Vis_glob.Input_pin(i_snk).Primitive = 3 Then GoTo Skip_COMPL_ip_list
-						If SYN_Globals_h.Source(i_src).Primitive = 3 Then GoTo Skip_COMPL_ip_list
+						If SYN_Vis_glob.Input_pin(i_snk).Primitive = SYN_e_h.Logic_Primitive_type.inv_gate Then GoTo Skip_COMPL_ip_list
+						If SYN_Globals_h.Source(i_src).Primitive = SYN_e_h.Logic_Primitive_type.inv_gate Then GoTo Skip_COMPL_ip_list
 						If SYN_Globals_h.And_Or_ALL_ckt = True Then
-							If SYN_Globals_h.Source(i_src).Primitive = 4 Or SYN_Globals_h.Source(i_src).Primitive = 5 Then GoTo Skip_COMPL_ip_list
+							If SYN_Globals_h.Source(i_src).Primitive = SYN_Vis_glob.and_input Or SYN_Globals_h.Source(i_src).Primitive = SYN_Vis_glob.or_input Then GoTo Skip_COMPL_ip_list
 						End If
 						If i_snk = SYN_Globals_h.Snk_count_totl And SYN_Globals_h.Part_count_totl > 1 Then
 							If i_src <= SYN_Globals_h.xstimLast Or SYN_Globals_h.OUT_Synchronous_SW = True Then GoTo Skip_COMPL_ip_list

@@ -175,7 +175,7 @@ Module SYN_Ssl_pp
                 ' already cut, applying the same rule again.
                 If (Input_pin(k + 1).Duplicate_part > 0 And Combinational_ckt_must_have_unique_netlist_numbers Or _
                     Input_pin(k + 1).Duplicate_part > 0 And And_Or_Singleton And _
-                    (Input_pin(k + 1).Primitive = 5 Or Input_pin(k + 1).Primitive = 4 And Parts_List_Primitive_count(5, 0) = 0)) Then
+                    (Input_pin(k + 1).Primitive = or_input Or Input_pin(k + 1).Primitive = and_input And Parts_List_Primitive_count(or_input, 0) = 0)) Then
 
                     For r = 1 To SSL_Src_count_max
 
@@ -609,12 +609,12 @@ Module SYN_Ssl_pp
                 If (Maximum_number_of_inputs_for_Primitive _
                     (Input_pin(i).Primitive) = Input_pin(i).Input_count) Then
 
-                    If Input_pin(i).Primitive = 5 Then
+                    If Input_pin(i).Primitive = or_input Then
 
                         ' Last_in_sort_list values are used as Source indexes, so the primitive of
                         ' the list's final source decides.
-                        If Source(Last_in_sort_list(i)).Primitive = 5 Or _
-                            (Source(Last_in_sort_list(i)).Primitive = 4 And _
+                        If Source(Last_in_sort_list(i)).Primitive = or_input Or _
+                            (Source(Last_in_sort_list(i)).Primitive = and_input And _
                             Source(Last_in_sort_list(i)).Input_count >= _
                             And_Inputs_needed_Max) Then
 
@@ -627,10 +627,10 @@ Module SYN_Ssl_pp
 
                         End If
 
-                    ElseIf Input_pin(i).Primitive = 4 And _
-                        Parts_List_Primitive_count(5, 0) = 0 Then
+                    ElseIf Input_pin(i).Primitive = and_input And _
+                        Parts_List_Primitive_count(or_input, 0) = 0 Then
 
-                        If Source(Last_in_sort_list(i)).Primitive = 4 Then
+                        If Source(Last_in_sort_list(i)).Primitive = and_input Then
 
                             SSL_base_list(i, 1) = Last_in_base_list(i)
                             SSL_sort_list(i, 1) = Last_in_sort_list(i)
@@ -684,14 +684,14 @@ Module SYN_Ssl_pp
             For i = 1 To Snk_count_totl_minus_1
 
                 ' A single-entry primitive 5 list supplies the value removed from other lists.
-                If SSL_base_list(i, 2) = 0 And Input_pin(i).Primitive = 5 Then
+                If SSL_base_list(i, 2) = 0 And Input_pin(i).Primitive = or_input Then
 
                     ' Search for cross coupled input
                     For k = 1 To Snk_count_totl_minus_1
 
                         ' This exits the k loop, so only pins before the first primitive 5 pin are
                         ' searched.
-                        If Input_pin(k).Primitive = 5 Then
+                        If Input_pin(k).Primitive = or_input Then
                             ' Primitive 5 singleton nor gates are not cross
                             ' coupled.This has been tested before this sub.
                             Exit For
@@ -832,7 +832,7 @@ Module SYN_Ssl_pp
                 ' A value no list uses fails the whole step unless its source is primitive 3.
                 If ssl_tag_cnt(k) = 0 Then
 
-                    If Source(k).Primitive <> 3 Then
+                    If Source(k).Primitive <> Logic_Primitive_type.inv_gate Then
 
                         Sink_stim_lists_OK = False
 

@@ -157,12 +157,12 @@ Module SYN_Ssl_pu
 
         ' This is true only when the output has fewer than 2 edges and exactly one primitive-10
         ' part is counted at index 0. The shared flag is recomputed on every call.
-        Output_EdgeCountAndDflopIs1 = (Output_vector_EdgeCount < 2) And Parts_List_Primitive_count(10, 0) = 1        'rem 22 Dec 2009
+        Output_EdgeCountAndDflopIs1 = (Output_vector_EdgeCount < 2) And Parts_List_Primitive_count(calnelio_, 0) = 1        'rem 22 Dec 2009
 
         'DFlip
         'synchronous  [clock = 1, data = 2  (if dlatch and/or dflipc are pure sync. DON'T work it out here b/c DFFX may be included in OUT]
         If (Input_pin(i_snk).Part = 50) Or _
-           (OUT_Synchronous_SW And Parts_List_Primitive_count(10, calnelio_ic_min) = 1 And _
+           (OUT_Synchronous_SW And Parts_List_Primitive_count(calnelio_, calnelio_ic_min) = 1 And _
                        Input_pin(i_snk).Input_count = calnelio_ic_min And _
                             ((Input_pin(i_snk).Pin_name = 1) Or (Input_pin(i_snk).Pin_name = 2))) Then
 
@@ -255,7 +255,7 @@ Dflip_end:
         Dim src_ptr As Integer = src_ptr_in
         If Input_pin(i_snk).Logic_class = Combinational_logic_class Then                 'If primitive = combinational logic
             src_ptr = Add_GATE_pu_gnd(i_snk, src_ptr, True)
-        ElseIf Input_pin(i_snk).Primitive = 10 Then              'primitive type = CALNELIO
+        ElseIf Input_pin(i_snk).Primitive = calnelio Then              'primitive type = CALNELIO
             src_ptr = Add_CALNELIO_pu_gnd(i_snk, src_ptr, True)
         End If
         Return src_ptr
@@ -271,15 +271,15 @@ Dflip_end:
             ' An inverting input, or primitive 6 or 9, is forced at any Position below
             ' Input_count, but only while Part_count_totl exceeds Inverter_Part_count_hi_totl.
             If Part_count_totl > Inverter_Part_count_hi_totl And _
-                    (Input_pin(i_snk).Inverts Or (Input_pin(i_snk).Primitive = 6 Or _
-                   Input_pin(i_snk).Primitive = 9)) And _
+                    (Input_pin(i_snk).Inverts Or (Input_pin(i_snk).Primitive = Logic_Primitive_type.xor_gate Or _
+                   Input_pin(i_snk).Primitive = Logic_Primitive_type.xnor_gate)) And _
                                 Input_pin(i_snk).Position < Input_pin(i_snk).Input_count Then
                 src_ptr = Add_GATE_pu_gnd(i_snk, src_ptr, True)                      'place new pin as virtual gnd
             ElseIf Input_pin(i_snk).Position + 1 < Input_pin(i_snk).Input_count Then
                 src_ptr = Add_GATE_pu_gnd(i_snk, src_ptr, False)                  'Parts_mode is not 2, but the call up is acting as though Parts_mode is 2. Hence false.
             End If
 
-        ElseIf Input_pin(i_snk).Primitive = 10 Then               'CALNELIO type gate
+        ElseIf Input_pin(i_snk).Primitive = calnelio Then               'CALNELIO type gate
 
             src_ptr = Add_CALNELIO_pu_gnd(i_snk, src_ptr, False)                  'Parts_mode is not 2, but the call up is acting as though Parts_mode is 2. Hence false.
         End If

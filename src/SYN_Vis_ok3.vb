@@ -47,7 +47,7 @@ Module SYN_Vis_ok3
 		
 		If src_output_number <> Input_pin(Next_column).Output_number Then
 			Part_touched_bkfd(src_output_number) = True
-			If Source(src_output_number).Primitive <> 3 Then
+			If Source(src_output_number).Primitive <> Logic_Primitive_type.inv_gate Then
 				For x = Source(src_output_number).First_input_col To Source(src_output_number).Last_input_col
 					Num = Perm_number(x)
 					' A number above 3 that is already tagged means the same signal reaches the
@@ -66,7 +66,7 @@ Module SYN_Vis_ok3
 
 					' This test uses <= while TRACE_BACK_and_FWD_series uses <. The clearing loop
 					' below repeats this same test, so every tag set here is removed.
-					If Source(Num).Primitive = 3 And Source(Num).Last_input_col <= Next_column Then
+					If Source(Num).Primitive = Logic_Primitive_type.inv_gate And Source(Num).Last_input_col <= Next_column Then
 						' This is a SERIES only expander gate, tag both inputs of this expander gate
 						' The expander must end in back of the next column. It cannot drive the next column
 						' or some column in back of the next column.
@@ -128,11 +128,11 @@ Module SYN_Vis_ok3
 		
 		' Undoes exactly the tags set above, so sibling branches start from the same counts.
 		If src_output_number <> Input_pin(Next_column).Output_number Then
-			If Source(src_output_number).Primitive <> 3 Then
+			If Source(src_output_number).Primitive <> Logic_Primitive_type.inv_gate Then
 				For x = Source(src_output_number).First_input_col To Source(src_output_number).Last_input_col
 					Num = Perm_number(x)
 					Expansion_signal_Count(Num) = 0
-					If Source(Num).Primitive = 3 And Source(Num).Last_input_col <= Next_column Then
+					If Source(Num).Primitive = Logic_Primitive_type.inv_gate And Source(Num).Last_input_col <= Next_column Then
 						' This is a SERIES only expander gate, tag both inputs of this expander gate
 						' The expander must end in back of the next column. It cannot drive the next column
 						' or some column in back of the next column.
@@ -183,7 +183,7 @@ Module SYN_Vis_ok3
 		End If
 		
 		' ..........................................................
-		If Source(src_output_number).Primitive <> 3 Then
+		If Source(src_output_number).Primitive <> Logic_Primitive_type.inv_gate Then
 			For x = Source(src_output_number).First_input_col To last_input_col
 				Num = Perm_number(x)
 				If Expansion_signal_Count(Num) <> 0 Then
@@ -197,7 +197,7 @@ Module SYN_Vis_ok3
 
 				' Strictly before Next_column here; the clearing loop at the end uses the same
 				' test.
-				If Source(Num).Primitive = 3 And Source(Num).Last_input_col < Next_column Then
+				If Source(Num).Primitive = Logic_Primitive_type.inv_gate And Source(Num).Last_input_col < Next_column Then
 					' This is a SERIES only expander gate, tag both inputs of this expander gate
 					' The expander must end in front of the next column.  If the expander drives the next
 					' column, expand algorithm therms are REDUNDANT.
@@ -274,11 +274,11 @@ Module SYN_Vis_ok3
 		
 		' Clears tags using the same tests as the tagging loop; this step is skipped on early
 		' exits.
-		If Source(src_output_number).Primitive <> 3 Then
+		If Source(src_output_number).Primitive <> Logic_Primitive_type.inv_gate Then
 			For x = Source(src_output_number).First_input_col To last_input_col
 				Num = Perm_number(x)
 				Expansion_signal_Count(Num) = 0
-				If Source(Num).Primitive = 3 And Source(Num).Last_input_col < Next_column Then
+				If Source(Num).Primitive = Logic_Primitive_type.inv_gate And Source(Num).Last_input_col < Next_column Then
 					Expansion_signal_Count(Perm_number(Source(Num).Last_input_col)) = 0
 				End If
 			Next x

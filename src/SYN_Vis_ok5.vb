@@ -46,7 +46,7 @@ Module SYN_Vis_ok5
 				Next j
 				
 				'... call And_Or_Redundancy2() function recursively
-				If Source(Perm_number(i)).Primitive = 4 Then
+				If Source(Perm_number(i)).Primitive = and_input Then
 					' Only primitive 4 sources are followed; the recursion stops at any other
 					' primitive.
 					If And_Or_Redundancy2(Perm_number(i)) Then
@@ -88,7 +88,7 @@ Module SYN_Vis_ok5
 		
         ' Primitive 5 gate: a part that is already tagged is refused. A primitive 3 source is
         ' refused unless the part given by NOT_Function is tagged exactly once.
-        If Input_pin(Next_column).Primitive = 5 Then
+        If Input_pin(Next_column).Primitive = or_input Then
             ' Check for Input term redundancy if term_cnt(PART_NUMBER) or term_cnt(inverted PART_NUMBER) is greater than the number of inputs-1
             ' in the first term then term of an AND expander.
             ' Trace all X input terms to the PI - if the next input are connected to the output of an AND gate then check each
@@ -100,14 +100,14 @@ Module SYN_Vis_ok5
                 If Tag_cnt(Next_number) <> 0 Then
                     Return True
                 End If
-                If Source(Next_number).Primitive = 3 Then
+                If Source(Next_number).Primitive = Logic_Primitive_type.inv_gate Then
                     ' Check inverter redundancy - each input term that connect to the AND gate input is check for inv(INVERTER) redundancy.
                     If Tag_cnt(NOT_Function(Next_number)) <> 1 Then
                         Return True
                     End If
                 End If
             End If
-        ElseIf Input_pin(Next_column).Primitive = 4 Then
+        ElseIf Input_pin(Next_column).Primitive = and_input Then
 			' Check for INPUT term redundancy if term_cnt(PART_NUMBER) or term_cnt(inverted PART_NUMBER) is greater than the number of inputs-1
 			' in the first term then term of an OR expander.
 			' Trace all X input terms to the PI - if the next input are connected to the output of an OR gate then check each

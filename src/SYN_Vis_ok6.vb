@@ -103,7 +103,7 @@ Module SYN_Vis_ok6
                         Return True
                     End If
                 End If
-                If Input_pin(Next_column).Primitive = 10 Then
+                If Input_pin(Next_column).Primitive = calnelio Then
                     ' SPECIAL CASE: SRFF (SR Flipflop)
                     ' 3) s = 0, r = 1, q(t+1) = 0
                     ' 4) s = 1, r = 1, q(t+1) - Feedback loop

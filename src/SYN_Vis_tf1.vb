@@ -82,7 +82,7 @@ Module SYN_Vis_tf1
         Total_parts_traced += 1
         Part_touched_rev(output_number) = True
         Save_FF_data_pin_Found = FF_data_pin_found
-        If Source(output_number).Primitive = 10 And Source(output_number).Input_count < 4 Then
+        If Source(output_number).Primitive = calnelio And Source(output_number).Input_count < 4 Then
             Calnelio_and_dffc_count += 1
         End If
 
@@ -143,7 +143,7 @@ Module SYN_Vis_tf1
             If Trace_fwd_rejects_Next_number Then Exit For
         Next
         Total_parts_traced -= 1
-        If Source(output_number).Primitive = 10 And Source(output_number).Input_count < 4 Then
+        If Source(output_number).Primitive = calnelio And Source(output_number).Input_count < 4 Then
             Calnelio_and_dffc_count -= 1
         End If
         ' Clearing the mark lets other paths pass through this part again.

@@ -67,7 +67,7 @@ Module SYN_Ff_init
         x_found = False
 
         ' Slot 10 is the primitive number that Insert_calnelio inserts.
-        If Parts_list_Initial_Primitive_flag(10, 0) = 1 Then
+        If Parts_list_Initial_Primitive_flag(calnelio, 0) = 1 Then
             If Not FF_Initialize_SW Then
                 If Xstim_count < 2 Then
                     str = "With less than (2) active IN_SIGNALs, flip-flops must be initialized"
@@ -99,7 +99,7 @@ Module SYN_Ff_init
         ' where the OUT_SIGNAL is x. The scan stops at a tic where the OUT_SIGNAL is x and no
         ' IN_SIGNAL is x.
         For tic = 1 To first_out_sync_clk_edge_tic
-            If Source(39).Vector(tic) = Lx Then
+            If Source(OUT_sig).Vector(tic) = Lx Then
                 x_found = True
                 x_search_complete = False '$$$7.10.11
                 For stim = xstimFirst To xstimLast
